@@ -322,6 +322,37 @@ Module DistributionMOD
     End Class
 
     ''' <summary>
+    ''' True when a method with valid parameters has a notable quantile below zero.
+    ''' </summary>
+    <System.Runtime.CompilerServices.Extension()> _
+    Public Function Below_0(ByVal d As IDistribution) As Boolean
+        For k As Integer = 1 To 3
+            If d(CType(k - 1, IDistribution.EstimationMethod)) Then
+                For i As Integer = 1 To d.NotableQuantiles.GetUpperBound(2)
+                    If d.NotableQuantiles(k, 1, i) < 0 Then Return True
+                Next
+            End If
+        Next
+        Return False
+    End Function
+
+    ''' <summary>
+    ''' True when a method with valid parameters has a notable quantile below the one of the
+    ''' previous, shorter, return period.
+    ''' </summary>
+    <System.Runtime.CompilerServices.Extension()> _
+    Public Function Below_i(ByVal d As IDistribution) As Boolean
+        For k As Integer = 1 To 3
+            If d(CType(k - 1, IDistribution.EstimationMethod)) Then
+                For i As Integer = 2 To d.NotableQuantiles.GetUpperBound(2)
+                    If d.NotableQuantiles(k, 1, i) < d.NotableQuantiles(k, 1, i - 1) Then Return True
+                Next
+            End If
+        Next
+        Return False
+    End Function
+
+    ''' <summary>
     ''' Common interface of the probability distributions.
     ''' </summary>
     Public Interface IDistribution
@@ -338,6 +369,7 @@ Module DistributionMOD
         Function FrequencyFactor(ByVal T As Double, ByVal Parameters() As Double, ByVal Stats As BasicStats, Optional ByVal Method As EstimationMethod = EstimationMethod.MOM) As Double
 
         ReadOnly Property Name() As String
+        Default Property StatusPAR(ByVal Method As EstimationMethod) As Boolean
         Property StatusPDF(ByVal Method As EstimationMethod) As Boolean
         Property StatusCDF(ByVal Method As EstimationMethod) As Boolean
         Property StatusQUA(ByVal Method As EstimationMethod) As Boolean

@@ -124,7 +124,7 @@ Module dist_GEV
             End Get
         End Property
 
-        Public Property StatusPAR(ByVal Method As DistributionMOD.IDistribution.EstimationMethod) As Boolean
+        Public Property StatusPAR(ByVal Method As DistributionMOD.IDistribution.EstimationMethod) As Boolean Implements DistributionMOD.IDistribution.StatusPAR
             Get
                 Select Case Method
                     Case DistributionMOD.IDistribution.EstimationMethod.MOM

@@ -1,5 +1,4 @@
 Imports ALEA.DistributionMOD
-Imports ALEA.DistributionMOD.IDistribution
 Imports ALEA.GammaBeta
 
 Module dist_PE3
@@ -111,7 +110,7 @@ Module dist_PE3
         End Property
 
         ' Estado de validade dos parâmetros 
-        Public Property StatusPAR(Method As EstimationMethod) As Boolean
+        Public Property StatusPAR(Method As EstimationMethod) As Boolean Implements IDistribution.StatusPAR
             Get
                 Select Case Method
                     Case EstimationMethod.MOM
@@ -861,13 +860,13 @@ Module dist_PE3
                 If (i + 1) = 1 Then
                     _numInt = Histograma.Histograma.NumIntMeth.Sturges
                 ElseIf (i + 1) = 2 Then
-                    _numInt = Histograma.Histograma.NumIntMeth.RaizQuadradaN
+                    _numInt = Histograma.Histograma.NumIntMeth.Scott
                 ElseIf (i + 1) = 3 Then
-                    _numInt = Histograma.Histograma.NumIntMeth.RiceBandeiraN
+                    _numInt = Histograma.Histograma.NumIntMeth.Freedman
                 ElseIf (i + 1) = 4 Then
-                    _numInt = Histograma.Histograma.NumIntMeth.FreedmanDiaconis
+                    _numInt = Histograma.Histograma.NumIntMeth.Knuth
                 ElseIf (i + 1) = 5 Then
-                    _numInt = Histograma.Histograma.NumIntMeth.ImphoffHubert
+                    _numInt = Histograma.Histograma.NumIntMeth.Shimazaki_Shinomoto
                 End If
 
                 ' ChiSquare Test

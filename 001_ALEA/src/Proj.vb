@@ -118,7 +118,7 @@ Module Proj
         Public Sub RecalcAll()
             ' Slot 0 is unused, so failed IDs start at index 1.
             Dim errList(0) As String
-            For Each dst As DistributionMOD.BaseDistribution In Me.myDistributions
+            For Each dst As DistributionMOD.IDistribution In Me.myDistributions
                 Try
                     dst.PerformCalc(Me.myStats)
                     ' A distribution is dropped if its calculation throws or if either Below flag

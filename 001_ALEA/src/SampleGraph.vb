@@ -194,20 +194,20 @@ Public Class SampleGraph
                     ' part of the data.
                     temp(i + 1) = Serie(i)
                 Next
-                Dim Xo As ScaleX = Histograma.Histograma.ScaleX.Normal, MethIntClasses As NumIntMeth
+                Dim Xo As ScaleX = Histograma.Histograma.ScaleX.Lin, MethIntClasses As NumIntMeth
                 ' Setting the index here raises cboTipoIntClasse_SelectedIndexChanged, and for
                 ' Sturges that handler calls RefreshGraph again.
                 If cboTipoIntClasse.SelectedIndex < 0 Then cboTipoIntClasse.SelectedIndex = 0
                 If cboTipoIntClasse.SelectedIndex = 0 Then
                     MethIntClasses = NumIntMeth.Sturges
                 ElseIf cboTipoIntClasse.SelectedIndex = 1 Then
-                    MethIntClasses = NumIntMeth.Scotts
+                    MethIntClasses = NumIntMeth.Scott
                 ElseIf cboTipoIntClasse.SelectedIndex = 2 Then
                     MethIntClasses = NumIntMeth.Freedman
                 ElseIf cboTipoIntClasse.SelectedIndex = 3 Then
                     MethIntClasses = NumIntMeth.Knuth
                 ElseIf cboTipoIntClasse.SelectedIndex = 4 Then
-                    MethIntClasses = NumIntMeth.ShimazakiandShinomoto
+                    MethIntClasses = NumIntMeth.Shimazaki_Shinomoto
                 ElseIf cboTipoIntClasse.SelectedIndex = 5 Then
                     MethIntClasses = NumIntMeth.Custom
                 End If

@@ -179,7 +179,7 @@ Module StatTests
         Next
 
         'Create and Histogram
-        Dim th As New Histograma.Histograma(MyData, intClass, Histograma.Histograma.ScaleX.Data)
+        Dim th As New Histograma.Histograma(MyData, intClass, Histograma.Histograma.ScaleX.Lin)
         Dim m As Integer = th.NumInterval
 
         'EXPECTED COUNTS FROM THE DISTRIBUTION

@@ -118,7 +118,7 @@ Module dist_EXP
         ''' CalculateParameters sets this flag from VerifyParameters, after all three estimates have
         ''' been computed.
         ''' </summary>
-        Property StatusPAR(ByVal Method As DistributionMOD.IDistribution.EstimationMethod) As Boolean
+        Property StatusPAR(ByVal Method As DistributionMOD.IDistribution.EstimationMethod) As Boolean Implements ALEA.DistributionMOD.IDistribution.StatusPAR
             Get
                 Dim output As Boolean
                 Select Case Method
@@ -586,15 +586,15 @@ jump:       Return output
                 ' The method applied to row j is chosen by j+1, so the order of rows follows this
                 ' mapping rather than the order of the observed-quantile columns.
                 If j + 1 = 1 Then
-                    method = Histograma.Histograma.NumIntMeth.POS1
+                    method = Histograma.Histograma.NumIntMeth.Sturges
                 ElseIf j + 1 = 2 Then
-                    method = Histograma.Histograma.NumIntMeth.WEI
+                    method = Histograma.Histograma.NumIntMeth.Scott
                 ElseIf j + 1 = 3 Then
-                    method = Histograma.Histograma.NumIntMeth.POS2
+                    method = Histograma.Histograma.NumIntMeth.Freedman
                 ElseIf j + 1 = 4 Then
-                    method = Histograma.Histograma.NumIntMeth.POS4
+                    method = Histograma.Histograma.NumIntMeth.Knuth
                 ElseIf j + 1 = 5 Then
-                    method = Histograma.Histograma.NumIntMeth.POS3
+                    method = Histograma.Histograma.NumIntMeth.Shimazaki_Shinomoto
                 End If
 
                 'MOM

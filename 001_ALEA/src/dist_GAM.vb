@@ -158,7 +158,7 @@ Module dist_GAM
         ''' cálculo de los parámetros</item>
         ''' </list>
         ''' </returns>
-        Public Property StatusPAR(ByVal Method As DistributionMOD.IDistribution.EstimationMethod) As Boolean
+        Public Property StatusPAR(ByVal Method As DistributionMOD.IDistribution.EstimationMethod) As Boolean Implements DistributionMOD.IDistribution.StatusPAR
             Get
                 Dim st As Boolean
                 Select Case Method
@@ -822,13 +822,13 @@ Module dist_GAM
                 If (k + 1) = 1 Then
                     IntMethodChi2 = Histograma.Histograma.NumIntMeth.Sturges
                 ElseIf (k + 1) = 2 Then
-                    IntMethodChi2 = Histograma.Histograma.NumIntMeth.Doane
-                ElseIf (k + 1) = 3 Then
-                    IntMethodChi2 = Histograma.Histograma.NumIntMeth.NOAA
-                ElseIf (k + 1) = 4 Then
                     IntMethodChi2 = Histograma.Histograma.NumIntMeth.Scott
+                ElseIf (k + 1) = 3 Then
+                    IntMethodChi2 = Histograma.Histograma.NumIntMeth.Freedman
+                ElseIf (k + 1) = 4 Then
+                    IntMethodChi2 = Histograma.Histograma.NumIntMeth.Knuth
                 ElseIf (k + 1) = 5 Then
-                    IntMethodChi2 = Histograma.Histograma.NumIntMeth.FreedmanDiaconis
+                    IntMethodChi2 = Histograma.Histograma.NumIntMeth.Shimazaki_Shinomoto
                 End If
                 'METODO DE LOS MOMENTOS ORDINARIOS
                 If Me.StatusPAR(DistributionMOD.IDistribution.EstimationMethod.MOM) Then

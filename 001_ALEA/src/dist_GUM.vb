@@ -119,7 +119,7 @@ Module dist_GUM
             End Get
         End Property
 
-        Public Property StatusPAR(ByVal Method As DistributionMOD.IDistribution.EstimationMethod) As Boolean
+        Public Property StatusPAR(ByVal Method As DistributionMOD.IDistribution.EstimationMethod) As Boolean Implements DistributionMOD.IDistribution.StatusPAR
             Get
                 Select Case Method
                     Case DistributionMOD.IDistribution.EstimationMethod.MOM
@@ -311,9 +311,8 @@ Module dist_GUM
 
             If Not VerifyParameters(Parameters) Then
                 CDF = -1
-                ' ML has no status slot. Its getter falls through and yields False, and its setter
-                ' does nothing.
-                If Method <> DistributionMOD.IDistribution.EstimationMethod.ML Then
+                ' MOM calls never touch the status flags; only MML and MMV calls record theirs.
+                If Method <> DistributionMOD.IDistribution.EstimationMethod.MOM Then
                     StatusCDF(Method) = False
                 End If
                 Exit Function
@@ -327,7 +326,7 @@ Module dist_GUM
             Dim w As Double = (x - b) / a
 
             'calcula a função de probabilidade acumulada
-            If Method <> DistributionMOD.IDistribution.EstimationMethod.ML Then
+            If Method <> DistributionMOD.IDistribution.EstimationMethod.MOM Then
                 ' IsValid is never cleared, so this only keeps an earlier failure. A status flag
                 ' never returns to True once set to False.
                 StatusCDF(Method) = IsValid And StatusCDF(Method)
@@ -349,7 +348,7 @@ Module dist_GUM
 
             If Not VerifyParameters(Parameters) Then
                 PDF = -1
-                If Method <> DistributionMOD.IDistribution.EstimationMethod.ML Then
+                If Method <> DistributionMOD.IDistribution.EstimationMethod.MOM Then
                     StatusPDF(Method) = False
                 End If
                 Exit Function
@@ -361,7 +360,7 @@ Module dist_GUM
 
             'calcula a variável reduzida
             Dim w As Double = (x - b) / a
-            If Method <> DistributionMOD.IDistribution.EstimationMethod.ML Then
+            If Method <> DistributionMOD.IDistribution.EstimationMethod.MOM Then
                 StatusPDF(Method) = IsValid And StatusPDF(Method)
             End If
             ' At x = location, this gives e^(−1)/a ≈ 0.368/a.
@@ -380,7 +379,7 @@ Module dist_GUM
             Dim alpha, beta As Double
             If Not VerifyParameters(Parameters) Then
                 QUA = -1
-                If Method <> DistributionMOD.IDistribution.EstimationMethod.ML Then
+                If Method <> DistributionMOD.IDistribution.EstimationMethod.MOM Then
                     StatusQUA(Method) = False
                 End If
                 Exit Function
@@ -391,7 +390,7 @@ Module dist_GUM
             beta = Parameters(2)
 
             'calcula a função quantil 
-            If Method <> DistributionMOD.IDistribution.EstimationMethod.ML Then
+            If Method <> DistributionMOD.IDistribution.EstimationMethod.MOM Then
                 StatusQUA(Method) = IsValid And StatusQUA(Method)
             End If
             ' Inverse of the CDF. prob must lie strictly inside (0, 1); 0 and 1 give infinite
@@ -413,7 +412,7 @@ Module dist_GUM
             ' T ≤ 1 is rejected for the same reason: Log(−Log(1 − 1/T)) needs 0 < 1 − 1/T < 1.
             If T <= 1 Then
                 FrequencyFactor = -1
-                If Method <> DistributionMOD.IDistribution.EstimationMethod.ML Then
+                If Method <> DistributionMOD.IDistribution.EstimationMethod.MOM Then
                     StatusFRF(Method) = False
                 End If
                 Exit Function
@@ -422,7 +421,7 @@ Module dist_GUM
 
             If Not VerifyParameters(Parameters) Then
                 FrequencyFactor = -1
-                If Method <> DistributionMOD.IDistribution.EstimationMethod.ML Then
+                If Method <> DistributionMOD.IDistribution.EstimationMethod.MOM Then
                     StatusFRF(Method) = False
                 End If
                 Exit Function
@@ -431,7 +430,7 @@ Module dist_GUM
             Dim EulerGamma As Double = -0.577215664901532860606512 ' Euler-Mascheroni constant, negated
             ' √6/π ≈ 0.7797 converts a standard deviation into the Gumbel scale.
             Dim alpha As Double = Sqrt(6) / PI
-            If Method <> DistributionMOD.IDistribution.EstimationMethod.ML Then
+            If Method <> DistributionMOD.IDistribution.EstimationMethod.MOM Then
                 StatusFRF(Method) = IsValid And StatusFRF(Method)
             End If
             ' The factor depends only on T, so it is the same for every method. The parameters are

@@ -1,5 +1,4 @@
 Imports GammaBeta
-Imports DistributionMOD.IDistribution
 Imports Histograma.Histograma
 
 Module dist_LN2
@@ -146,7 +145,7 @@ Module dist_LN2
         ''' <param name="Method">Método de estimación de parámetros</param>
         ''' <returns>un booleano que indica el estado de los parámetros de la distribución obtenidos con un método en particular.</returns>
         ''' <remarks></remarks>
-        Public Property StatusPAR(ByVal Method As EstimationMethod) As Boolean
+        Public Property StatusPAR(ByVal Method As EstimationMethod) As Boolean Implements IDistribution.StatusPAR
             Get
                 Select Case Method
                     Case EstimationMethod.MOM
@@ -816,15 +815,15 @@ Module dist_LN2
             For i As Integer = 1 To 5
 
                 If i + 1 = 1 Then
-                    intm1 = NumIntMeth.ABebu
-                ElseIf i + 1 = 2 Then
-                    intm1 = NumIntMeth.Rice
-                ElseIf i + 1 = 3 Then
-                    intm1 = NumIntMeth.Scott
-                ElseIf i + 1 = 4 Then
-                    intm1 = NumIntMeth.FreedmanD
-                ElseIf i + 1 = 5 Then
                     intm1 = NumIntMeth.Sturges
+                ElseIf i + 1 = 2 Then
+                    intm1 = NumIntMeth.Scott
+                ElseIf i + 1 = 3 Then
+                    intm1 = NumIntMeth.Freedman
+                ElseIf i + 1 = 4 Then
+                    intm1 = NumIntMeth.Knuth
+                ElseIf i + 1 = 5 Then
+                    intm1 = NumIntMeth.Shimazaki_Shinomoto
                 End If
 
                 ' A method whose parameters failed verification is not tested and gets -1 in all

@@ -139,7 +139,7 @@ Module dist_LN3
         End Property
 
         'Define se os parametros são validos (true) ou não (false) - por MOM, ....
-        Public Property StatusPAR(ByVal Method As IDistribution.EstimationMethod) As Boolean
+        Public Property StatusPAR(ByVal Method As IDistribution.EstimationMethod) As Boolean Implements IDistribution.StatusPAR
             Get
                 Dim result As Boolean
                 Select Case Method

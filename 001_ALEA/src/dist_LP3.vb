@@ -110,7 +110,7 @@ Module dist_LP3
 
             End Get
         End Property
-        Public Property StatusPAR(ByVal Method As DistributionMOD.IDistribution.EstimationMethod) As Boolean
+        Public Property StatusPAR(ByVal Method As DistributionMOD.IDistribution.EstimationMethod) As Boolean Implements DistributionMOD.IDistribution.StatusPAR
             Get
                 Select Case Method
                     Case DistributionMOD.IDistribution.EstimationMethod.MOM
@@ -609,15 +609,15 @@ Module dist_LP3
                 ' Row iChi holds the result for the binning picked by Case iChi + 1.
                 Select Case iChi + 1
                     Case 1
-                        chiM = Histograma.Histograma.NumIntMeth.CarrilloEPriori
-                    Case 2
-                        chiM = Histograma.Histograma.NumIntMeth.NormalDistribution
-                    Case 3
-                        chiM = Histograma.Histograma.NumIntMeth.NormalDistributionDiscretized
-                    Case 4
-                        chiM = Histograma.Histograma.NumIntMeth.SquareRoot
-                    Case 5
                         chiM = Histograma.Histograma.NumIntMeth.Sturges
+                    Case 2
+                        chiM = Histograma.Histograma.NumIntMeth.Scott
+                    Case 3
+                        chiM = Histograma.Histograma.NumIntMeth.Freedman
+                    Case 4
+                        chiM = Histograma.Histograma.NumIntMeth.Knuth
+                    Case 5
+                        chiM = Histograma.Histograma.NumIntMeth.Shimazaki_Shinomoto
                 End Select
 
 

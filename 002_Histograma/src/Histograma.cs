@@ -10,7 +10,8 @@ namespace Histograma
             Freedman = 1,
             Sturges = 2,
             Shimazaki_Shinomoto = 3,
-            Knuth = 4
+            Knuth = 4,
+            Custom = 5
         }
         public enum ScaleX
         {
