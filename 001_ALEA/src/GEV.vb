@@ -950,7 +950,7 @@ Module dist_GEV
 
             Dim meth As Histograma.Histograma.NumIntMeth
             For i = 1 To 5
-                Select Case i + 1
+                Select Case i
                     Case 1
                         meth = CType(2, Histograma.Histograma.NumIntMeth)
                     Case 2

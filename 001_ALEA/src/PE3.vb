@@ -857,15 +857,15 @@ Module dist_PE3
             ' intervalo de classe
             For i As Integer = 1 To 5
                 Dim _numInt As Histograma.Histograma.NumIntMeth
-                If (i + 1) = 1 Then
+                If i = 1 Then
                     _numInt = Histograma.Histograma.NumIntMeth.Sturges
-                ElseIf (i + 1) = 2 Then
+                ElseIf i = 2 Then
                     _numInt = Histograma.Histograma.NumIntMeth.Scott
-                ElseIf (i + 1) = 3 Then
+                ElseIf i = 3 Then
                     _numInt = Histograma.Histograma.NumIntMeth.Freedman
-                ElseIf (i + 1) = 4 Then
+                ElseIf i = 4 Then
                     _numInt = Histograma.Histograma.NumIntMeth.Knuth
-                ElseIf (i + 1) = 5 Then
+                ElseIf i = 5 Then
                     _numInt = Histograma.Histograma.NumIntMeth.Shimazaki_Shinomoto
                 End If
 

@@ -583,17 +583,16 @@ jump:       Return output
             'CHI-Square test
             For j = 1 To 5
                 Dim method As Histograma.Histograma.NumIntMeth
-                ' The method applied to row j is chosen by j+1, so the order of rows follows this
-                ' mapping rather than the order of the observed-quantile columns.
-                If j + 1 = 1 Then
+                ' Row j takes the j-th class rule, in the order of ctlFitDist's class rule combo.
+                If j = 1 Then
                     method = Histograma.Histograma.NumIntMeth.Sturges
-                ElseIf j + 1 = 2 Then
+                ElseIf j = 2 Then
                     method = Histograma.Histograma.NumIntMeth.Scott
-                ElseIf j + 1 = 3 Then
+                ElseIf j = 3 Then
                     method = Histograma.Histograma.NumIntMeth.Freedman
-                ElseIf j + 1 = 4 Then
+                ElseIf j = 4 Then
                     method = Histograma.Histograma.NumIntMeth.Knuth
-                ElseIf j + 1 = 5 Then
+                ElseIf j = 5 Then
                     method = Histograma.Histograma.NumIntMeth.Shimazaki_Shinomoto
                 End If
 

@@ -819,15 +819,15 @@ Module dist_GAM
             Next
             '------------------------------------------------------------------------------------------
             For k = 1 To 5
-                If (k + 1) = 1 Then
+                If k = 1 Then
                     IntMethodChi2 = Histograma.Histograma.NumIntMeth.Sturges
-                ElseIf (k + 1) = 2 Then
+                ElseIf k = 2 Then
                     IntMethodChi2 = Histograma.Histograma.NumIntMeth.Scott
-                ElseIf (k + 1) = 3 Then
+                ElseIf k = 3 Then
                     IntMethodChi2 = Histograma.Histograma.NumIntMeth.Freedman
-                ElseIf (k + 1) = 4 Then
+                ElseIf k = 4 Then
                     IntMethodChi2 = Histograma.Histograma.NumIntMeth.Knuth
-                ElseIf (k + 1) = 5 Then
+                ElseIf k = 5 Then
                     IntMethodChi2 = Histograma.Histograma.NumIntMeth.Shimazaki_Shinomoto
                 End If
                 'METODO DE LOS MOMENTOS ORDINARIOS

@@ -554,7 +554,7 @@ Module dist_GUM
             Dim NumIntMethod As Histograma.Histograma.NumIntMeth
             For i = 1 To 5
                 'define o metodo de calculo do numero de intervalos
-                Select Case i + 1
+                Select Case i
                     Case 1
                         NumIntMethod = CType(2, Histograma.Histograma.NumIntMeth)
                     Case 2

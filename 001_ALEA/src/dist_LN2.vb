@@ -814,15 +814,15 @@ Module dist_LN2
 
             For i As Integer = 1 To 5
 
-                If i + 1 = 1 Then
+                If i = 1 Then
                     intm1 = NumIntMeth.Sturges
-                ElseIf i + 1 = 2 Then
+                ElseIf i = 2 Then
                     intm1 = NumIntMeth.Scott
-                ElseIf i + 1 = 3 Then
+                ElseIf i = 3 Then
                     intm1 = NumIntMeth.Freedman
-                ElseIf i + 1 = 4 Then
+                ElseIf i = 4 Then
                     intm1 = NumIntMeth.Knuth
-                ElseIf i + 1 = 5 Then
+                ElseIf i = 5 Then
                     intm1 = NumIntMeth.Shimazaki_Shinomoto
                 End If
 

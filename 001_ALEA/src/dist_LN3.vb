@@ -798,17 +798,17 @@ Module dist_LN3
             ' skipped.
             For i = 1 To 5
                 'figure 
-                Select Case (i + 1)
+                Select Case i
                     Case 1
                         metodo = 2 'Sturges
                     Case 2
-                        metodo = 0 'excel
+                        metodo = 0 'Scott
                     Case 3
-                        metodo = 1 'scott
+                        metodo = 1 'Freedman
                     Case 4
-                        metodo = 4 'doane
+                        metodo = 4 'Knuth
                     Case 5
-                        metodo = 3 'freedman
+                        metodo = 3 'Shimazaki-Shinomoto
                 End Select
 
                 If StatusPAR(DistributionMOD.IDistribution.EstimationMethod.MOM) Then

@@ -606,8 +606,8 @@ Module dist_LP3
 
             'bondad de ajuste
             For iChi = 1 To 5
-                ' Row iChi holds the result for the binning picked by Case iChi + 1.
-                Select Case iChi + 1
+                ' Row iChi holds the result for the binning picked by Case iChi.
+                Select Case iChi
                     Case 1
                         chiM = Histograma.Histograma.NumIntMeth.Sturges
                     Case 2
