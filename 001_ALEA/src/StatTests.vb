@@ -206,8 +206,9 @@ Module StatTests
 
         'Test statistics
         Dim di As New GammaBeta.ChisqDist(GDL) 'gl == grados de libertad
-        ' pValue is the chi-squared CDF at the statistic, so it rises toward 1 as the fit worsens.
-        pValue = di.cdf(StatTest)
+        ' pValue is the upper tail of the chi-squared distribution at the statistic, Q(GDL/2,
+        ' StatTest/2), so it falls toward 0 as the fit worsens.
+        pValue = di.gammq(0.5 * GDL, 0.5 * StatTest)
         NumInt = m
 
     End Sub
