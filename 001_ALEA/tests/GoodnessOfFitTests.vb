@@ -22,4 +22,38 @@ Public Class GoodnessOfFitTests
         Next
     End Sub
 
+    ''' <summary>
+    ''' The Goodness of fit tab as frmMain leaves it after a load, with the MOM node of a fit
+    ''' selected and the first class rule, Sturges, chosen.
+    ''' </summary>
+    Private Function TestsOf(ByVal file As String, ByVal dist As String) As ctlFitDist
+        LoadProject(file)
+        prj.RecalcAll()
+        Dim c As New ctlFitDist
+        c.InitialiseForm()
+        c.tvGoodnesOfFit.SelectedNode = c.tvGoodnesOfFit.Nodes.Cast(Of TreeNode)().First(Function(n) n.Text = dist).Nodes(0)
+        c.cboTipoIntClasse.SelectedIndex = 0
+        c.FillFormGoodnessOfFit()
+        Return c
+    End Function
+
+    <Fact>
+    Public Sub KolmogorovSmirnovShowsThePValueAndAcceptsAGoodFit()
+        Using c = TestsOf("skewed.txt", "Gumbel")
+            Dim pv As Double = prj.myDistributions.ItemByName("Gumbel").GoodnessOfFit(1, 1, 2)
+            Assert.Equal("p-value = " & Math.Round(pv, 4), c.lblPValueKS.Text)
+            Assert.True(pv > 0.05)
+            Assert.StartsWith("ACCEPT", c.lblResultKS.Text)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub BothTestsRejectAFitToATwoPeakedSeries()
+        ' Twenty values near 10 and twenty near 100: no exponential has that shape.
+        Using c = TestsOf("bimodal.txt", "Exponential")
+            Assert.StartsWith("REJECT", c.lblResultKS.Text)
+            Assert.StartsWith("REJECT", c.lblResultX2.Text)
+        End Using
+    End Sub
+
 End Class

@@ -11,4 +11,12 @@ Public Class LoadTests
         Assert.Equal(12.0, prj.myStats.l2, 9)
     End Sub
 
+    <Fact>
+    Public Sub ANonNumericLineThrowsAndKeepsTheLoadedSeries()
+        LoadProject("five.txt")
+        Assert.ThrowsAny(Of Exception)(Sub() ReadFile(DataFile("bad.txt")))
+        Assert.Equal(5, prj.myStats.n)
+        Assert.Equal(32.0, prj.myStats.Mean, 9)
+    End Sub
+
 End Class
