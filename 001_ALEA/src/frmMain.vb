@@ -115,9 +115,13 @@ Public Class frmMain
                     ' failed to load.
                     Exit Sub
                 End Try
+            Else
+                ' A cancelled dialog leaves the project as it is, so no fit is dropped for want of
+                ' data.
+                Exit Sub
             End If
         End With
-        ' Reached after a successful load and also when the dialog is cancelled.
+        ' Reached only after a successful load.
         Me.Cursor = Cursors.WaitCursor
         prj.RecalcAll()
         CtlFitDist1.InitialiseForm()
