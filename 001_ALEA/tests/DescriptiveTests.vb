@@ -35,8 +35,8 @@ Public Class DescriptiveTests
     End Sub
 
     <Fact>
-    Public Sub TheCustomClassCountMustBeAnIntegerOfTwoOrMore()
-        ' cmdRefreshUserHisto_Click draws only when both checks pass.
+    Public Sub TheCustomClassCountMustBeAPositiveInteger()
+        ' cmdRefreshUserHisto_Click draws only for a positive integer of 2 or more.
         Assert.True(IsCommonIntegerNumber("2", True))
         Assert.False(IsCommonIntegerNumber("2.5", True))
         Assert.False(IsCommonIntegerNumber("abc", True))
