@@ -730,10 +730,11 @@ Module dist_GUM
 
             Dim alpha As Double = Par(DistributionMOD.IDistribution.EstimationMethod.MOM)(1)
             Dim beta As Double
-            Dim x1 As Double = 0
-            ' The search starts from [0, 100 × MOM scale], so the MOM parameters must already
-            ' exist. If the MOM scale is 0 (a constant sample), x1 = x2 and zbrac throws, which
-            ' sends this fit to the Catch.
+            Dim x1 As Double = 0.1 * alpha
+            ' The search starts from [0.1 × MOM scale, 100 × MOM scale], so the MOM parameters
+            ' must already exist. At 0 every Exp term underflows and f = 0, so the search would
+            ' slide below 0. If the MOM scale is 0 (a constant sample), x1 = x2 and zbrac throws,
+            ' which sends this fit to the Catch.
             Dim x2 As Double = 100 * alpha
 
             Try

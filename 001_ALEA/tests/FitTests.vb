@@ -27,6 +27,18 @@ Public Class FitTests
     End Sub
 
     <Fact>
+    Public Sub GumbelMaximumLikelihoodFitsASkewedSeries()
+        LoadProject("skewed.txt")
+        prj.RecalcAll()
+        Dim gum = prj.myDistributions.ItemByType(TypeDist.GUM)
+        Assert.True(gum(DistributionMOD.IDistribution.EstimationMethod.MMV))
+        ' Solved apart: alpha = mean - sum(x e^(-x/alpha)) / sum(e^(-x/alpha)), u = alpha ln(n / sum(e^(-x/alpha))).
+        Dim p = gum.Par(DistributionMOD.IDistribution.EstimationMethod.MMV)
+        Assert.Equal(36.798, p(1), 3)
+        Assert.Equal(100.193, p(2), 3)
+    End Sub
+
+    <Fact>
     Public Sub AFitWithANegativeQuantileIsDropped()
         ' One flood of 1000 among 39 of 1: the exponential MOM origin, mean - SD, is far below 0.
         LoadProject("outlier.txt")
