@@ -43,7 +43,7 @@ namespace Histograma
             _NumIntMeth = aNumIntMeth;
             _ScaleX = aScaleX;
 
-            SortedData = aData;
+            SortedData = (double[])aData.Clone();
             SortedData[0] = double.NegativeInfinity;
             Array.Sort(SortedData);
             NumData = Data.GetUpperBound(0);
@@ -70,7 +70,7 @@ namespace Histograma
             _NumIntMeth = NumIntMeth.Scott;
             _ScaleX = aScaleX;
 
-            SortedData = aData;
+            SortedData = (double[])aData.Clone();
             SortedData[0] = double.NegativeInfinity;
             Array.Sort(SortedData);
             NumData = Data.GetUpperBound(0);
@@ -118,7 +118,8 @@ namespace Histograma
                 Microsoft.VisualBasic.Interaction.MsgBox("Method must be Sturges, Scott, Knuth, Shimazaki_Shinomoto or Freedman");
             }
 
-            NumInterval = (int)System.Math.Round(System.Math.Floor((MAX - MIN) / delta));
+            // Equal values leave no range to split: they make one class.
+            NumInterval = MAX > MIN ? (int)System.Math.Round(System.Math.Floor((MAX - MIN) / delta)) : 1;
         }
         void CalculateBounds()
         {
