@@ -66,8 +66,8 @@ Public Class AlphaLabel
         Set(ByVal Value As Color)
             _InactiveColor = Value
             If Active Then
-                MyBase.ForeColor = MakeAlpha(AlphaSelect, myForeColor)
-                Me.Label1.ForeColor = MakeAlpha(AlphaSelect, myForeColor)
+                MyBase.ForeColor = MakeAlpha(If(Selected, AlphaSelect, AlphaUnSelect), myForeColor)
+                Me.Label1.ForeColor = MakeAlpha(If(Selected, AlphaSelect, AlphaUnSelect), myForeColor)
             Else
                 MyBase.ForeColor = MakeAlpha(AlphaUnSelect, Value)
                 Me.Label1.ForeColor = MakeAlpha(AlphaUnSelect, Value)

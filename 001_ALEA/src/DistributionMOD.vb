@@ -231,6 +231,8 @@ Module DistributionMOD
                     d = New dist_LP3.LP3
                 Case IDistribution.TypeDist.PE3
                     d = New dist_PE3.PE3
+                Case Else
+                    Throw New ArgumentException("There is no distribution of type " & iType.ToString & ".", "iType")
             End Select
             List.Add(d)
         End Sub

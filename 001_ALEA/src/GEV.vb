@@ -539,9 +539,7 @@ Module dist_GEV
 #Region "FrequencyFactor"
 
         Public Function FrequencyFactor(ByVal T As Double, ByVal Method As DistributionMOD.IDistribution.EstimationMethod, ByVal Stats As DistributionMOD.BasicStats) As System.Double Implements DistributionMOD.IDistribution.FrequencyFactor
-            ' Method is not passed on, so the overload below runs with its default MOM and leaves
-            ' StatusFRF unchanged.
-            FrequencyFactor = FrequencyFactor(T, Me.Par(Method), Stats)
+            FrequencyFactor = FrequencyFactor(T, Me.Par(Method), Stats, Method)
         End Function
 
         ''' <summary>
@@ -711,9 +709,9 @@ Module dist_GEV
                         Dim rel_VarT(6, 9) As Double
 
 
-                        ' The table below covers k from -0.4 to 0.4 in steps of 0.1. A larger k is
-                        ' rejected here.
-                        If k > 0.4 Then
+                        ' The table below covers k from -0.4 to 0.4 in steps of 0.1. A k outside it
+                        ' is rejected here.
+                        If k > 0.4 Or k < -0.4 Then
                             StandardError = -1
                             Me.StatusSER(Method) = False
                             Exit Function

@@ -45,6 +45,7 @@ Module Globals
                 Exit While
             End If
         End While
+        sr.Close()
         If error_format Then
             Throw New Exception("An error occurred while reading the data file. Verify that the file contains non-numeric data.")
         End If
@@ -198,11 +199,12 @@ Module Globals
                 .RestoreDirectory = True
 
                 If .ShowDialog() = DialogResult.OK Then
-                    Dim stream As Stream = File.Open(.FileName, FileMode.Open)
-                    Dim bf As New BinaryFormatter
-                    bf = New BinaryFormatter
-                    box = CType(bf.Deserialize(stream), Proj.Project)
-                    stream.Close()
+                    Using stream As Stream = File.Open(.FileName, FileMode.Open)
+                        Dim bf As New BinaryFormatter
+                        bf = New BinaryFormatter
+                        bf.Binder = New ProjectBinder
+                        box = CType(bf.Deserialize(stream), Proj.Project)
+                    End Using
                     box.ProjFile = openFileDialog1.FileName
                     MessageBox.Show("Project successfully opened", "ALEA", MessageBoxButtons.OK, MessageBoxIcon.Information)
                     prj = box
@@ -212,6 +214,19 @@ Module Globals
             MessageBox.Show("An error occurred while opening the project.", "ERROR", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
+
+    ''' <summary>
+    ''' Lets a project file create only ALEA's own types and the list that holds its
+    ''' distributions; any other type it names stops the load.
+    ''' </summary>
+    Private Class ProjectBinder
+        Inherits System.Runtime.Serialization.SerializationBinder
+        Public Overrides Function BindToType(ByVal assemblyName As String, ByVal typeName As String) As Type
+            Dim t As Type = GetType(Proj.Project).Assembly.GetType(typeName)
+            If t IsNot Nothing Or typeName = GetType(ArrayList).FullName Then Return If(t, GetType(ArrayList))
+            Throw New System.Runtime.Serialization.SerializationException("A project file cannot hold " & typeName)
+        End Function
+    End Class
 
     Sub NewPrj()
         If prj.Saved = False Then

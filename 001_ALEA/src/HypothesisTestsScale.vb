@@ -29,7 +29,7 @@ Public Class HypothesisTestsScale
         Dim x As Single = 30.0F
         Dim i As Integer
 
-        Dim g As Graphics = CreateGraphics()
+        Dim g As Graphics = e.Graphics
 
 
         g.Clear(MyBase.BackColor)
@@ -113,6 +113,7 @@ Public Class HypothesisTestsScale
             g.FillPolygon(Brushes.LightGray, slider)
             g.DrawPolygon(Pens.DimGray, slider)
         End If
+        paint.Dispose() : fon.Dispose() : sopt.Dispose() : sf.Dispose()
 
 
     End Sub

@@ -462,14 +462,17 @@ Module dist_PE3
                     Dim alpha As Double = Parameters(1)
                     beta = Parameters(2)
                     Dim gama As Double = Parameters(3)
-                    ' q is the distance from gama in units of alpha; the density is zero mass
-                    ' below gama. For x < gama, q is negative, and Math.Pow returns NaN for a
-                    ' non-integer beta - 1; that NaN is returned as is.
+                    ' q is the distance from gama in units of alpha; there is no mass below gama,
+                    ' where q is negative, so the density there is 0.
                     q = (x - gama) / alpha
                     If Method <> EstimationMethod.MOM Then Me.StatusPDF(Method) = st And Me.StatusPDF(Method)
                     ' This is the three-parameter gamma density q^(beta-1)·e^(-q) /
                     ' (alpha·Γ(beta)).
-                    y = (1 / Math.Exp(gammln(beta))) * (1 / alpha) * (Math.Pow(q, beta - 1)) * Math.Exp(-q)
+                    If q < 0 Then
+                        y = 0
+                    Else
+                        y = (1 / Math.Exp(gammln(beta))) * (1 / alpha) * (Math.Pow(q, beta - 1)) * Math.Exp(-q)
+                    End If
                 Catch ex As Exception
                     y = -1
                     If Method <> EstimationMethod.MOM Then Me.StatusPDF(Method) = False
@@ -548,9 +551,7 @@ Module dist_PE3
         ''' <returns>FRF</returns>
         ''' <remarks></remarks>
         Public Function FrequencyFactor(T As Double, Method As EstimationMethod, Stats As BasicStats) As Double Implements IDistribution.FrequencyFactor
-            ' EstimationMethod.MOM is passed instead of Method, so this overload never changes any
-            ' FRF status flag.
-            Return Me.FrequencyFactor(T, Me.Par(Method), Stats, EstimationMethod.MOM)
+            Return Me.FrequencyFactor(T, Me.Par(Method), Stats, Method)
         End Function
 
         ''' <summary>
@@ -1117,8 +1118,12 @@ Module dist_PE3
                 Me.Par(EstimationMethod.MMV).SetValue(IT.iGama, 3)
 
             Catch ex As Exception
-                ' Any exception from the Newton search clears the status. The parameter array
-                ' keeps whatever values it held before.
+                ' Any exception from the Newton search clears the status and fills the parameters
+                ' with -1, as the MML fit does, so an earlier fit's values cannot pass
+                ' VerifyParameters again.
+                Me.Par(EstimationMethod.MMV).SetValue(-1, 1)
+                Me.Par(EstimationMethod.MMV).SetValue(-1, 2)
+                Me.Par(EstimationMethod.MMV).SetValue(-1, 3)
                 Me.StatusPAR(EstimationMethod.MMV) = False
             End Try
 
@@ -1227,7 +1232,7 @@ Module dist_PE3
                 Dim xg(50), Dgama(50) As Double
                 Dim G01, G02, dG As Double
                 Dim b As Boolean
-                Dim stAux As BasicStats
+                Dim stAux As New BasicStats
 
                 S1 = 0
                 S2 = 0
@@ -1316,9 +1321,9 @@ Module dist_PE3
                         If Math.Abs(Dgama(i)) < ymin Then ymin = Math.Abs(Dgama(i))
                     Next i
 
+                    ' If no root was found, every entry equals 999999.9 and there is no fit.
+                    If ymin = 999999.9 Then Throw New System.Exception("erro (DoNewton - PE3): nenhuma raiz encontrada")
                     For i = 1 To 50
-                        ' If no root was found, every entry equals 999999.9 and iGama becomes
-                        ' xg(50), which stays 0 unless it was set.
                         If Math.Abs(Dgama(i)) = ymin Then Me.iGama = xg(i)
                     Next i
                     For i = 1 To st.N

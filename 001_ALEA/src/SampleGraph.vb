@@ -123,7 +123,7 @@ Public Class SampleGraph
                     .XAxis.Title.IsVisible = False
                     .YAxis.Title.IsVisible = False
                     Dim list1 As New PointPairList
-                    list1.Add(SerieOrderedAD, SerieAD2)
+                    list1.Add(SerieAD2, SerieOrderedAD)
                     Dim list2 As New PointPairList
                     list2.Add(x, y)
 
@@ -144,8 +144,10 @@ Public Class SampleGraph
                     Select Case cboPlotPos.SelectedIndex
                         Case -1
                             ' Setting SelectedIndex raises cboPlotPos_SelectedIndexChanged, which
-                            ' calls RefreshGraph again before this call finishes drawing.
+                            ' calls RefreshGraph again before this call finishes drawing; its curve
+                            ' is cleared so that this call draws the only one.
                             cboPlotPos.SelectedIndex = 0
+                            .CurveList.Clear()
                             EPos = PlotPosition.Weibull
                         Case 0
                             EPos = PlotPosition.Weibull
@@ -159,10 +161,9 @@ Public Class SampleGraph
                             EPos = PlotPosition.Cunnane
                     End Select
                     For i = 0 To N - 1
-                        ' The probability of rank i+1 out of N is rounded to two decimals and then
-                        ' turned into a return period T = 1/(1-p); for example, p = 0.90 gives T =
-                        ' 10 years.
-                        SerieAR(i) = Math.Round(EmpiricalProbability(EPos, (i + 1), N), 2)
+                        ' The probability of rank i+1 out of N is turned into a return period T =
+                        ' 1/(1-p); for example, p = 0.90 gives T = 10 years.
+                        SerieAR(i) = EmpiricalProbability(EPos, (i + 1), N)
                         SerieAR(i) = 1 / (1 - SerieAR(i))
                     Next
                     Dim SerieStd(N - 1) As Double
@@ -196,8 +197,12 @@ Public Class SampleGraph
                 Next
                 Dim Xo As ScaleX = Histograma.Histograma.ScaleX.Lin, MethIntClasses As NumIntMeth
                 ' Setting the index here raises cboTipoIntClasse_SelectedIndexChanged, and for
-                ' Sturges that handler calls RefreshGraph again.
-                If cboTipoIntClasse.SelectedIndex < 0 Then cboTipoIntClasse.SelectedIndex = 0
+                ' Sturges that handler calls RefreshGraph again; its bars are cleared so that
+                ' this call draws the only ones.
+                If cboTipoIntClasse.SelectedIndex < 0 Then
+                    cboTipoIntClasse.SelectedIndex = 0
+                    .CurveList.Clear()
+                End If
                 If cboTipoIntClasse.SelectedIndex = 0 Then
                     MethIntClasses = NumIntMeth.Sturges
                 ElseIf cboTipoIntClasse.SelectedIndex = 1 Then
@@ -212,8 +217,12 @@ Public Class SampleGraph
                     MethIntClasses = NumIntMeth.Custom
                 End If
                 If MethIntClasses = NumIntMeth.Custom Then
-                    ' The text is converted without checking; it is only validated in
-                    ' cmdRefreshUserHisto_Click.
+                    ' Until the box holds a whole number of 2 or more, which cmdRefreshUserHisto_Click
+                    ' asks for, no histogram is drawn.
+                    If Not IsCommonIntegerNumber(txtUserNumInterval.Text, True) OrElse CInt(txtUserNumInterval.Text) < 2 Then
+                        Me.zed.Refresh()
+                        Exit Sub
+                    End If
                     Intervalo = New Histograma.Histograma(temp, CInt(txtUserNumInterval.Text), Xo)
                 Else
                     Intervalo = New Histograma.Histograma(temp, MethIntClasses, Xo)

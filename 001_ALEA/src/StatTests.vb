@@ -18,7 +18,6 @@ Module StatTests
             If ((x(i) > x(i + 1)) And (x(i) > x(i - 1))) Then RunsSum = RunsSum + 1
             If ((x(i) < x(i + 1)) And (x(i) < x(i - 1))) Then RunsSum = RunsSum + 1
         Next i
-        RunsSum += 2
 
         ' n = 20 gives an expected count of 12 and a variance of (320 - 29) / 90 = 3.23.
         Tm = (2 * (n - 2)) / 3
@@ -201,8 +200,9 @@ Module StatTests
             End If
         Next i
 
-        'Degrees of freedom
-        GDL = GDL + (m - d.NumPar)
+        ' Degrees of freedom: one is lost to the fixed total count and one to each fitted
+        ' parameter.
+        GDL = GDL + (m - 1 - d.NumPar)
 
         'Test statistics
         Dim di As New GammaBeta.ChisqDist(GDL) 'gl == grados de libertad

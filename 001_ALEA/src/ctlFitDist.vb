@@ -486,8 +486,8 @@ Public Class ctlFitDist
         Dim j As Integer
         Dim k As Integer
 
-        ' Index 0 is unused and series k takes colour k + 1, so at most eight listed series can be
-        ' drawn.
+        ' Index 0 is unused and series k takes colour k Mod 8 + 1, so the eight colours repeat
+        ' from the ninth listed series on.
         Dim myColors(8) As Color
 
         myColors(1) = Color.Red
@@ -537,6 +537,9 @@ Public Class ctlFitDist
 
         'Probability Posiutions
         Dim pp As PlotPosition
+        ' InitialiseForm leaves no position chosen; the graph then takes the first, Weibull, and
+        ' shows it.
+        If cboPlotPosition.SelectedIndex < 0 Then cboPlotPosition.SelectedIndex = 0
         pp = CType(cboPlotPosition.SelectedIndex, PlotPosition)
 
         'Observed
@@ -622,7 +625,7 @@ Public Class ctlFitDist
             plClNotable = New PointPairList(xnotable, ynotable)
             Dim liClNotable As LineItem
 
-            liClNotable = myPane.AddCurve(CStr(lstUsedDist.Items(k)), plClNotable, myColors(k + 1))
+            liClNotable = myPane.AddCurve(CStr(lstUsedDist.Items(k)), plClNotable, myColors(k Mod 8 + 1))
             liClNotable.Line.Width = 2
             liClNotable.Line.IsAntiAlias = True
             liClNotable.Line.IsSmooth = True
@@ -635,9 +638,9 @@ Public Class ctlFitDist
                 Dim liUp As LineItem
                 ' The empty label keeps this band line out of the legend, so each band has a
                 ' single legend entry.
-                liUp = myPane.AddCurve("", plClUp, myColors(k + 1))
+                liUp = myPane.AddCurve("", plClUp, myColors(k Mod 8 + 1))
                 Dim liDown As LineItem
-                liDown = myPane.AddCurve(lstUsedDist.Items(k) & " (" & cboSignificanceLevel.SelectedItem & "% IC)", plClDown, myColors(k + 1))
+                liDown = myPane.AddCurve(lstUsedDist.Items(k) & " (" & cboSignificanceLevel.SelectedItem & "% IC)", plClDown, myColors(k Mod 8 + 1))
 
                 liUp.Line.Width = 1
                 liUp.Line.IsAntiAlias = True
@@ -1001,8 +1004,9 @@ Public Class ctlFitDist
         End If
         If tvGoodnesOfFit.SelectedNode.Parent Is Nothing Then
             ' Selecting a distribution node jumps to its first method, which raises AfterSelect
-            ' again, so FillFormGoodnessOfFit runs twice. Nodes(0) requires the distribution to
-            ' have at least one method child.
+            ' again, so FillFormGoodnessOfFit runs twice. A distribution with no valid method has
+            ' no method child, and there is nothing to test.
+            If tvGoodnesOfFit.SelectedNode.Nodes.Count = 0 Then Exit Sub
             tvGoodnesOfFit.SelectedNode = tvGoodnesOfFit.SelectedNode.Nodes(0)
         End If
 

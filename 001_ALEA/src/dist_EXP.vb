@@ -371,8 +371,12 @@ Module dist_EXP
                         Me.StatusPDF(Method) = Flag And Me.StatusPDF(Method)
                     End If
                     ' For example, with Alpha=10, Epslon=5 and x=15, the density is 0.1 * e^-1 ≈
-                    ' 0.0368.
-                    output = 1 / Alpha * Math.Exp(-(x - Epslon) / Alpha)
+                    ' 0.0368. Below Epslon the density is 0, as the CDF is.
+                    If x < Epslon Then
+                        output = 0
+                    Else
+                        output = 1 / Alpha * Math.Exp(-(x - Epslon) / Alpha)
+                    End If
                 Catch ex As Exception
                     output = -1
                     If Method <> IDistribution.EstimationMethod.MOM Then
@@ -417,9 +421,7 @@ Module dist_EXP
             Return output
         End Function
         Function FrequencyFactor(ByVal T As Double, ByVal Method As ALEA.DistributionMOD.IDistribution.EstimationMethod, ByVal Stats As ALEA.DistributionMOD.BasicStats) As Double Implements ALEA.DistributionMOD.IDistribution.FrequencyFactor
-            ' MOM is always passed here, whatever Method is, so calls through this overload never
-            ' change StatusFRF. Only the parameters come from Method's estimate.
-            Return FrequencyFactor(T, Me.Par(Method), Stats, DistributionMOD.IDistribution.EstimationMethod.MOM)
+            Return FrequencyFactor(T, Me.Par(Method), Stats, Method)
         End Function
         ''' <summary>
         ''' For the exponential distribution, the mean is Epslon + Alpha and the standard deviation

@@ -596,7 +596,7 @@ Module dist_GAM
         ''' <param name="Stats">Estadísticos</param>
         ''' <returns>Factor de frecuencia KT</returns>
         Public Function FrequencyFactor(ByVal T As Double, ByVal Method As DistributionMOD.IDistribution.EstimationMethod, ByVal Stats As DistributionMOD.BasicStats) As Double Implements DistributionMOD.IDistribution.FrequencyFactor
-            Return FrequencyFactor(T, Me.Par(Method), Stats)
+            Return FrequencyFactor(T, Me.Par(Method), Stats, Method)
         End Function
         '-----------------------------------------------------------------------------------------------
         ''' <summary>
@@ -723,7 +723,7 @@ Module dist_GAM
                             Dim k As Double = ftrigammaBeta - (1 / beta)
                             Dim m As Double = 1 / (beta * k)
                             Dim p As Double = (beta * ftrigammaBeta) - 1.0#
-                            Dim t1 As Double = ((1 + (z * kT)) / Math.Sqrt(beta))
+                            Dim t1 As Double = (1 + (z * kT) / Math.Sqrt(beta))
                             t1 *= t1
                             Dim t2 As Double = (kT * kT) / (4.0# * beta)
                             Dim t3 As Double = (dKT * dKT) / (beta * beta)

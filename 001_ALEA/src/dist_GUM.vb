@@ -401,7 +401,7 @@ Module dist_GUM
 
         Public Function FrequencyFactor(ByVal T As Double, ByVal Method As DistributionMOD.IDistribution.EstimationMethod, _
                                         ByVal Stats As DistributionMOD.BasicStats) As Double Implements DistributionMOD.IDistribution.FrequencyFactor
-            Return FrequencyFactor(T, Par(Method), Stats, DistributionMOD.IDistribution.EstimationMethod.MOM)
+            Return FrequencyFactor(T, Par(Method), Stats, Method)
         End Function
 
         Public Function FrequencyFactor(ByVal T As Double, ByVal Parameters() As Double, ByVal Stats As DistributionMOD.BasicStats, _

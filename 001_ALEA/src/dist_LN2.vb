@@ -575,9 +575,7 @@ Module dist_LN2
         ''' <returns>Double con el valor del factor de frecuencia</returns>
         ''' <remarks></remarks>
         Public Function FrequencyFactor(ByVal T As Double, ByVal Method As EstimationMethod, ByVal Stats As BasicStats) As Double Implements IDistribution.FrequencyFactor
-            ' Method is not passed on, so the inner overload runs with its default MOM and never
-            ' changes StatusFRF on this path.
-            Return FrequencyFactor(T, Par(Method), Stats)
+            Return FrequencyFactor(T, Par(Method), Stats, Method)
         End Function
 
         ''' <summary>

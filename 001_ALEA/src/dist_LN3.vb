@@ -521,7 +521,7 @@ Module dist_LN3
         ''' <returns>Value of the Frequency factor</returns>
         Public Function FrequencyFactor(ByVal T As Double, ByVal Method As DistributionMOD.IDistribution.EstimationMethod, ByVal Stats As DistributionMOD.BasicStats) As Double Implements DistributionMOD.IDistribution.FrequencyFactor
 
-            Return FrequencyFactor(T, Me.Par(Method), Stats, IDistribution.EstimationMethod.MOM)
+            Return FrequencyFactor(T, Me.Par(Method), Stats, Method)
 
         End Function
 
@@ -1009,14 +1009,14 @@ Module dist_LN3
         End Sub
 
         ''' <summary>
-        ''' Maximum-likelihood fit. The search starts from the MOM Par(1), so CalculateParametersMOM
-        ''' must run before this; Calculate_parameters keeps that order.
+        ''' Maximum-likelihood fit. The search starts from the MOM lower bound Par(3), so
+        ''' CalculateParametersMOM must run before this; Calculate_parameters keeps that order.
         ''' </summary>
         Private Sub CalculateParametersMMV(ByVal Stats As DistributionMOD.BasicStats)
 
             ' CALCULA OS PARAMETROS PELO METODO DA maxima verosimilhança
             ' variaveis locais
-            Dim lambda1 As Double = Me.Par(IDistribution.EstimationMethod.MOM)(1)     'valor inicial
+            Dim lambda1 As Double = Me.Par(IDistribution.EstimationMethod.MOM)(3)     'valor inicial
             ' If the start value is at or above the sample minimum, it is pulled to 90% of the
             ' minimum (minimum 50 gives 45). fpear takes Log(Data - a), so the bound must stay
             ' below every data point.
@@ -1031,9 +1031,10 @@ Module dist_LN3
             Dim J As Integer
 
             'Par(3)=limite
-            x01 = 0.0
-            ' The first bracket for the lower bound runs from 0 to lambda1. zbrac may widen it and
-            ' writes the new ends back through ByRef.
+            x01 = 0.9999 * Stats.Minimum
+            ' The first bracket for the lower bound runs from just below the sample minimum, the
+            ' highest value it can take, down to lambda1. zbrac may widen it and writes the new
+            ' ends back through ByRef.
             x02 = lambda1
 
 

@@ -386,7 +386,7 @@ Module dist_LP3
                 ' k2·gamma = (k²−1)c, k3·gamma² = (k³−6k)c²/3, k4·gamma³ = (k²−1)c³, k5·gamma⁴ =
                 ' k·c⁴. 4.286694101508916E-05 = 1/23328 = (1/3)(1/6)^5 gives the c⁵/3 term.
                 ' Example: prob = 0.99 (k ≈ 2.326) and BETA = 4 (gamma = 1) give z ≈ 3.03.
-                z = k + k2 * gamma + k3 * gamma ^ 2 - k4 * gamma ^ 3 + k5 * gamma ^ 4 - (4.286694101508916E-05) * gamma ^ 5
+                z = k + k2 * gamma + k3 * gamma ^ 2 - k4 * gamma ^ 3 + k5 * gamma ^ 4 + (4.286694101508916E-05) * gamma ^ 5
                 If Method <> 0 Then Me.StatusQUA(Method) = b0 And Me.StatusQUA(Method)
                 ' The quantile in x is the exponential of the log-space quantile mu + z·σ.
                 QUA = Math.Exp(mu + z * Math.Sqrt(sigma2))
@@ -396,7 +396,7 @@ Module dist_LP3
             End Try
         End Function
         Public Function FrequencyFactor(ByVal T As Double, ByVal Method As DistributionMOD.IDistribution.EstimationMethod, ByVal Stats As DistributionMOD.BasicStats) As Double Implements DistributionMOD.IDistribution.FrequencyFactor
-            FrequencyFactor = FrequencyFactor(T, Me.Par(Method), Stats)
+            FrequencyFactor = FrequencyFactor(T, Me.Par(Method), Stats, Method)
         End Function
         Public Function FrequencyFactor(ByVal T0 As Double, ByVal Parameters() As Double, ByVal Stats As DistributionMOD.BasicStats, Optional ByVal Method As DistributionMOD.IDistribution.EstimationMethod = DistributionMOD.IDistribution.EstimationMethod.MOM) As Double Implements DistributionMOD.IDistribution.FrequencyFactor
             Dim b0 As Boolean = True
@@ -426,7 +426,7 @@ Module dist_LP3
                 k4 = (k ^ 2 - 1) / 216
                 k5 = k / 1296
                 If Method <> 0 Then Me.StatusFRF(Method) = b0 And Me.StatusFRF(Method)
-                FrequencyFactor = k + k2 * gamma + k3 * gamma ^ 2 - k4 * gamma ^ 3 + k5 * gamma ^ 4 - (4.286694101508916E-05) * gamma ^ 5
+                FrequencyFactor = k + k2 * gamma + k3 * gamma ^ 2 - k4 * gamma ^ 3 + k5 * gamma ^ 4 + (4.286694101508916E-05) * gamma ^ 5
             Catch ex As Exception
                 FrequencyFactor = -1 : If Method <> 0 Then Me.StatusFRF(Method) = False
                 Exit Function
@@ -467,10 +467,10 @@ Module dist_LP3
                         k3 = 2 * (k ^ 3 - 6 * k) / 216
                         k4 = (k ^ 2 - 1) / 216
                         k5 = k / 1296
-                        z = k + k2 * gamma + k3 * gamma ^ 2 - k4 * gamma ^ 3 + k5 * gamma ^ 4 - (4.286694101508916E-05) * gamma ^ 5
+                        z = k + k2 * gamma + k3 * gamma ^ 2 - k4 * gamma ^ 3 + k5 * gamma ^ 4 + (4.286694101508916E-05) * gamma ^ 5
                         ' dK is the derivative of z with respect to gamma, taken term by term from
                         ' the series.
-                        Dim dK As Double = k2 + k3 * 2 * gamma - k4 * 3 * gamma ^ 2 + k5 * 4 * gamma ^ 3 - (4.286694101508916E-05) * 5 * gamma ^ 4
+                        Dim dK As Double = k2 + k3 * 2 * gamma - k4 * 3 * gamma ^ 2 + k5 * 4 * gamma ^ 3 + (4.286694101508916E-05) * 5 * gamma ^ 4
                         ' a11 through a33 sum to the n-scaled variance factor of the log-space
                         ' quantile. VAR divides it by n, so SIGMA shrinks as 1/√n.
                         Dim a11 As Double = 1
@@ -535,7 +535,7 @@ Module dist_LP3
                         xt = (dlower + dupper) / 2
                 End Select
 
-                Me.StatusSER(Method) = b0 And Me.StatusCDF(Method)
+                Me.StatusSER(Method) = b0 And Me.StatusSER(Method)
                 Return xt
             Catch ex As Exception
                 StandardError = -1 : Me.StatusSER(Method) = False

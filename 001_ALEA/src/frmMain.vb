@@ -189,10 +189,12 @@ Public Class frmMain
             Dim myPen As New Pen(Color.FromArgb(60, 0, 0, 0), i)
             myPen.LineJoin = LineJoin.Round
             e.Graphics.DrawPath(myPen, myPath)
+            myPen.Dispose()
         Next i
         Dim myBrush As New SolidBrush(Color.White)
         ' The white fill covers the inner half of each stroke, leaving only the outer shadow.
         e.Graphics.FillPath(myBrush, myPath)
+        mySB.Dispose() : myFont.Dispose() : myFormat.Dispose() : myPath.Dispose() : myBrush.Dispose()
 
     End Sub
 
@@ -215,12 +217,16 @@ Public Class frmMain
     End Sub
 
     Private Sub lblAddDataSerie_MouseEnter(sender As Object, e As System.EventArgs) Handles lblAddDataSerie.MouseEnter
+        Dim oldFont As Font = lblAddDataSerie.Font
         lblAddDataSerie.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Bold Or System.Drawing.FontStyle.Underline, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        oldFont.Dispose()
         lblAddDataSerie.ForeColor = Color.Blue
     End Sub
 
     Private Sub lblAddDataSerie_MouseLeave(sender As Object, e As System.EventArgs) Handles lblAddDataSerie.MouseLeave
+        Dim oldFont As Font = lblAddDataSerie.Font
         lblAddDataSerie.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        oldFont.Dispose()
         lblAddDataSerie.ForeColor = Color.Black
     End Sub
 

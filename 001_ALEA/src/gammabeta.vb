@@ -1037,7 +1037,7 @@ Module GammaBeta
             Dim a2, zz As Double
             If (z < 0) Then Throw New Exception("bad z in KSdist")
             If (z = 0) Then
-                Return 0.0
+                Return 1.0
             ElseIf (z < 1.18) Then
                 ' Above 1.18, Q is summed directly so that values near 0 are not lost in 1 - P.
                 Return 1.0 - pks(z)

@@ -43,4 +43,41 @@ Public Class DescriptiveTests
         Assert.False(IsCommonIntegerNumber("-3", True))
     End Sub
 
+    <Fact>
+    Public Sub TheHistogramIsDrawnOnceWhenNoRuleIsChosenYet()
+        LoadProject("skewed.txt")
+        Using g As New SampleGraph
+            g.SetSerie(prj.myStats.Data)
+            g.rdbHistograma.Checked = True
+            g.cboTipoIntClasse.SelectedIndex = -1
+            Assert.Equal(1, g.zed.GraphPane.CurveList.Count)
+            ' A custom count that is no whole number draws nothing until it is mended.
+            g.cboTipoIntClasse.SelectedItem = "Custom"
+            g.txtUserNumInterval.Text = ""
+            g.rdbSerieFreqRel.Checked = True
+            Assert.Equal(0, g.zed.GraphPane.CurveList.Count)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TheQuantilePlotsPutEachValueWhereItsAxisSays()
+        ' 1 to 150: with Hazen the largest value has p = 149.5 / 150 and T = 300 years.
+        Dim y(150) As Double
+        For i As Integer = 1 To 150
+            y(i) = i
+        Next
+        Using g As New SampleGraph
+            g.SetSerie(y)
+            g.rdbQQPlot.Checked = True
+            Dim qq = g.zed.GraphPane.CurveList(0)
+            Assert.Equal("Q theoretical", g.zed.GraphPane.XAxis.Title.Text)
+            Assert.Equal(New GammaBeta.Normaldist(0, 1).invcdf(1 / 151), qq.Points(0).X, 9)
+            Assert.Equal((150 - 75.5) / Math.Sqrt(150 * 151 / 12), qq.Points(149).Y, 9)
+            g.rdbCurvaQuantis.Checked = True
+            g.cboPlotPos.SelectedIndex = 2
+            Dim T = g.zed.GraphPane.CurveList(0)
+            Assert.Equal(300, T.Points(149).X, 6)
+            Assert.True(T.Points(148).X < T.Points(149).X)
+        End Using
+    End Sub
 End Class

@@ -71,4 +71,20 @@ Public Class FrequencyAnalysisTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub UpdateGraphDrawsMoreFitsThanColoursAndShowsThePlottingPositionItTakes()
+        Using c = TablesOf("skewed.txt", "Gumbel")
+            ' After a load no plotting position is chosen.
+            Assert.Equal(-1, c.cboPlotPosition.SelectedIndex)
+            For Each dist As DistributionMOD.IDistribution In prj.myDistributions
+                For Each m In {"MOM", "MMV", "MML"}
+                    If c.lstUsedDist.Items.Count < 9 Then c.lstUsedDist.Items.Add(dist.Name & " (" & m & ")")
+                Next
+            Next
+            c.RedrawGraph()
+            Assert.Equal(10, c.zed.GraphPane.CurveList.Count)
+            Assert.Equal(c.zed.GraphPane.CurveList(1).Color, c.zed.GraphPane.CurveList(9).Color)
+            Assert.Equal("Weibull", c.cboPlotPosition.SelectedItem)
+        End Using
+    End Sub
 End Class

@@ -45,6 +45,8 @@ Public Class GoodnessOfFitTests
             Assert.True(pv > 0.05)
             Assert.StartsWith("ACCEPT", c.lblResultKS.Text)
         End Using
+        ' No distance at all leaves no doubt.
+        Assert.Equal(1.0, New GammaBeta.KSDist().qks(0))
     End Sub
 
     <Fact>
@@ -56,4 +58,33 @@ Public Class GoodnessOfFitTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub TheChiSquaredPValueLosesADegreeOfFreedomToTheTotalAndOneToEachParameter()
+        LoadProject("skewed.txt")
+        prj.RecalcAll()
+        Dim gum = prj.myDistributions.ItemByName("Gumbel")
+        For r As Integer = 1 To 5
+            ' Slot 3 holds the statistic, 4 the p-value and 5 the class count.
+            Dim df As Integer = gum.GoodnessOfFit(r, 1, 5) - 1 - 2
+            Assert.Equal(New GammaBeta.ChisqDist(df).gammq(df / 2, gum.GoodnessOfFit(r, 1, 3) / 2), gum.GoodnessOfFit(r, 1, 4), 9)
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub AFitWithNoValidMethodHasNothingToTest()
+        ' Negatively skewed: Pearson 3 has no valid method, so its node has no method child.
+        LoadProject("negskew.txt")
+        prj.RecalcAll()
+        Using f As New Form, c As New ctlFitDist
+            ' Shown on the Goodness of fit tab, so that selecting a node raises AfterSelect.
+            f.Controls.Add(c)
+            f.Show()
+            c.TabControl1.SelectedTab = c.TabPage3
+            c.InitialiseForm()
+            Dim node = c.tvGoodnesOfFit.Nodes.Cast(Of TreeNode)().First(Function(n) n.Text = "Pearson-3")
+            Assert.Equal(0, node.Nodes.Count)
+            c.tvGoodnesOfFit.SelectedNode = node
+            Assert.Same(node, c.tvGoodnesOfFit.SelectedNode)
+        End Using
+    End Sub
 End Class

@@ -19,4 +19,13 @@ Public Class LoadTests
         Assert.Equal(32.0, prj.myStats.Mean, 9)
     End Sub
 
+    <Fact>
+    Public Sub ReadFileLetsGoOfTheFile()
+        LoadProject("five.txt")
+        Assert.ThrowsAny(Of Exception)(Sub() ReadFile(DataFile("bad.txt")))
+        For Each name In {"five.txt", "bad.txt"}
+            Using New FileStream(DataFile(name), FileMode.Open, FileAccess.ReadWrite, FileShare.None)
+            End Using
+        Next
+    End Sub
 End Class
