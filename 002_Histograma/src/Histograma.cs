@@ -100,7 +100,7 @@ namespace Histograma
 
             if (_NumIntMeth == NumIntMeth.Freedman)
             {
-                double iq = SortedData[(int)System.Math.Round(System.Math.Floor(NumData * 0.75))] - SortedData[(int)System.Math.Round(System.Math.Floor(NumData * 0.25))];
+                double iq = SortedData[(int)System.Math.Floor(NumData * 0.75)] - SortedData[(int)System.Math.Floor(NumData * 0.25)];
                 delta = 2 * iq * System.Math.Pow(NumData, (-1.0 / 3.0));
             }
             else if (_NumIntMeth == NumIntMeth.Scott)
@@ -119,7 +119,7 @@ namespace Histograma
             }
 
             // Equal values leave no range to split: they make one class.
-            NumInterval = MAX > MIN ? (int)System.Math.Round(System.Math.Floor((MAX - MIN) / delta)) : 1;
+            NumInterval = MAX > MIN ? (int)System.Math.Floor((MAX - MIN) / delta) : 1;
         }
         void CalculateBounds()
         {
@@ -160,7 +160,7 @@ namespace Histograma
                 delta = (MAX - MIN) / NumInterval;
                 for (int i = 1; i <= NumData; i++)
                 {
-                    j = (int)System.Math.Round(System.Math.Floor(1 + (Data[i] - MIN) / delta));
+                    j = (int)System.Math.Floor(1 + (Data[i] - MIN) / delta);
                     
                     if (j < 1)
                         j = 1;
@@ -174,7 +174,7 @@ namespace Histograma
                 delta = (System.Math.Log(MAX) - System.Math.Log(MIN)) / NumInterval;
                 for (int i = 1; i <= NumData; i++)
                 {
-                    j = (int)System.Math.Round(System.Math.Floor(1 + (System.Math.Log(Data[i]) - System.Math.Log(MIN)) / delta));
+                    j = (int)System.Math.Floor(1 + (System.Math.Log(Data[i]) - System.Math.Log(MIN)) / delta);
                     
                     if (j < 1)
                         j = 1;
@@ -207,7 +207,7 @@ namespace Histograma
                 Nk = new int[i + 1];
                 for (int k = 1; k <= NumData; k++)
                 {
-                    j = (int)System.Math.Round(System.Math.Floor(1 + (Data[k] - MIN) / deltatemp));
+                    j = (int)System.Math.Floor(1 + (Data[k] - MIN) / deltatemp);
                     if (j < 1) j = 1;
                     if (j > i) j = i;
                     Nk[j] = Nk[j] + 1;
@@ -250,13 +250,12 @@ namespace Histograma
                 Nk = new int[i + 1];
                 for (int k = 1; k <= NumData; k++)
                 {
-                    j = (int)System.Math.Round(System.Math.Floor(1 + (Data[k] - MIN) / deltatemp));
+                    j = (int)System.Math.Floor(1 + (Data[k] - MIN) / deltatemp);
                     if (j < 1) j = 1;
                     if (j > i) j = i;
                     Nk[j] = Nk[j] + 1;
                 }
 
-                Summy = 0;
                 Summyy = 0;
                 Summy = NumData * System.Math.Log(i) + gammln(i / 2.0) - gammln(NumData + i / 2.0) - i * gammln(1.0 / 2.0);
                 for (int k = 1; k <= i; k++)
@@ -285,10 +284,9 @@ namespace Histograma
             if (xx <= 0)
                 throw new Exception("bad arg in gammln");
 
-            double xa = xx;
-            double xb = xa;
-            double xc = xa + 5.2421875;
-            xc = (xa + 0.5) * System.Math.Log(xc) - xc;
+            double xb = xx;
+            double xc = xx + 5.2421875;
+            xc = (xx + 0.5) * System.Math.Log(xc) - xc;
             double xd = 0.999999999999997092;
             int j = 0;
             do
@@ -297,7 +295,7 @@ namespace Histograma
                 xd += Coefficients[j] / xb;
                 j++;
             } while (j <= 13);
-            return xc + System.Math.Log(2.5066282746310005 * xd / xa);
+            return xc + System.Math.Log(2.5066282746310005 * xd / xx);
         }
 
     }
