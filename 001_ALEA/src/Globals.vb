@@ -57,8 +57,7 @@ Module Globals
     End Function
 
     Public Function ReplacePV(ByVal txt As String) As Double
-        Dim NIF As New System.Globalization.NumberFormatInfo
-        NIF = System.Globalization.NumberFormatInfo.CurrentInfo
+        Dim NIF As System.Globalization.NumberFormatInfo = System.Globalization.NumberFormatInfo.CurrentInfo
         Dim SReal As String = NIF.NumberDecimalSeparator
         Dim i As Integer
         For i = 0 To txt.Length - 1
@@ -105,15 +104,14 @@ Module Globals
     End Function
 
     Public Function SoNumeros(ByVal Keyascii As Short, ByVal txt As String) As Short
-        Dim NIF As New System.Globalization.NumberFormatInfo
-        NIF = System.Globalization.NumberFormatInfo.CurrentInfo
+        Dim NIF As System.Globalization.NumberFormatInfo = System.Globalization.NumberFormatInfo.CurrentInfo
         Dim SReal As String = NIF.NumberDecimalSeparator
-        If CType(Chr(Keyascii), String) = SReal Then
+        If Chr(Keyascii) = SReal Then
             If InStr(txt, SReal) <> 0 Then
                 Return 0
             End If
         End If
-        If InStr("1234567890" & SReal, CType(Chr(Keyascii), String)) = 0 Then
+        If InStr("1234567890" & SReal, Chr(Keyascii)) = 0 Then
             SoNumeros = 0
         Else : SoNumeros = Keyascii
         End If
@@ -124,7 +122,7 @@ Module Globals
     End Function
 
     Public Function SoInteiros(ByVal Keyascii As Short) As Short
-        If InStr("1234567890", CType(Chr(Keyascii), String)) = 0 Then
+        If InStr("1234567890", Chr(Keyascii)) = 0 Then
             SoInteiros = 0
         Else : SoInteiros = Keyascii
         End If
@@ -201,7 +199,6 @@ Module Globals
                 If .ShowDialog() = DialogResult.OK Then
                     Using stream As Stream = File.Open(.FileName, FileMode.Open)
                         Dim bf As New BinaryFormatter
-                        bf = New BinaryFormatter
                         bf.Binder = New ProjectBinder
                         box = CType(bf.Deserialize(stream), Proj.Project)
                     End Using

@@ -174,7 +174,7 @@ Module StatTests
         ' 1-based copy for the histogram; element 0 is left at zero.
         Dim MyData(n) As Double
         For i As Integer = 1 To n
-            MyData(i) = CDbl(data(i))
+            MyData(i) = data(i)
         Next
 
         'Create and Histogram
@@ -230,7 +230,7 @@ Module StatTests
         ' A 0-based copy, so the sort below leaves the caller's array in its order.
         Dim x(n - 1) As Double
         For i = 0 To n - 1
-            x(i) = CDbl(data(i + 1))
+            x(i) = data(i + 1)
         Next i
 
         Dim fn_x As Double, sn_x As Double
@@ -255,7 +255,7 @@ Module StatTests
             d1 = Math.Max(Math.Abs(Dn - Fx), Math.Abs(sn_x - Fx))
 
             'lets pick the max difference
-            If d1 > StatTest Then StatTest = CDbl(d1)
+            If d1 > StatTest Then StatTest = d1
 
             'this sn(x) will be the previous step in the next iteration
             Dn = sn_x
