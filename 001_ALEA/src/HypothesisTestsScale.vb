@@ -66,45 +66,43 @@ Public Class HypothesisTestsScale
 
         ' Draw slider marker
         Dim slider(2) As Point
-        Dim rem1, rem2, rem4, rem5 As Single
-        rem1 = 8
-        rem2 = 4
-        rem5 = 28 + h
+        Dim markerLength, markerHalfWidth, markerX, markerY As Single
+        markerLength = 8
+        markerHalfWidth = 4
+        markerY = 28 + h
 
         ' Above 0.100 the pointer becomes a left-pointing arrow at the left end.
         If pvalue > 100 Then
-            rem4 = rem1
-            rem5 = 28 + h
-            slider(0) = New Point(rem4, rem5)
-            slider(1) = New Point(rem4, rem5 + 2 * rem2)
-            slider(2) = New Point(0, rem5 + rem2)
+            markerX = markerLength
+            slider(0) = New Point(markerX, markerY)
+            slider(1) = New Point(markerX, markerY + 2 * markerHalfWidth)
+            slider(2) = New Point(0, markerY + markerHalfWidth)
         ElseIf pvalue > 50 And pvalue <= 100 Then
             ' Each cell is linear only within its own range, e.g. pvalue 75 gives
             ' 30*(75-100)/-50+30 = 45.
-            rem4 = 30 * (pvalue - 100) / -50 + 30
-            slider(0) = New Point(rem4, rem5)
-            slider(1) = New Point(rem4 + rem2, rem5 + rem1)
-            slider(2) = New Point(rem4 - rem2, rem5 + rem1)
-            g.DrawLine(Pens.Brown, rem4, rem5 - 2, rem4, 28)
+            markerX = x * (pvalue - 100) / -50 + x
+            slider(0) = New Point(markerX, markerY)
+            slider(1) = New Point(markerX + markerHalfWidth, markerY + markerLength)
+            slider(2) = New Point(markerX - markerHalfWidth, markerY + markerLength)
+            g.DrawLine(Pens.Brown, markerX, markerY - 2, markerX, 28)
         ElseIf pvalue > 25 And pvalue <= 50 Then
-            rem4 = 30 * (pvalue - 50) / -25 + 60
-            slider(0) = New Point(rem4, rem5)
-            slider(1) = New Point(rem4 + rem2, rem5 + rem1)
-            slider(2) = New Point(rem4 - rem2, rem5 + rem1)
-            g.DrawLine(Pens.Brown, rem4, rem5 - 2, rem4, 28)
+            markerX = x * (pvalue - 50) / -25 + 2 * x
+            slider(0) = New Point(markerX, markerY)
+            slider(1) = New Point(markerX + markerHalfWidth, markerY + markerLength)
+            slider(2) = New Point(markerX - markerHalfWidth, markerY + markerLength)
+            g.DrawLine(Pens.Brown, markerX, markerY - 2, markerX, 28)
         ElseIf pvalue >= 10 And pvalue <= 25 Then
-            rem4 = 30 * (pvalue - 25) / -15 + 90
-            slider(0) = New Point(rem4, rem5)
-            slider(1) = New Point(rem4 + rem2, rem5 + rem1)
-            slider(2) = New Point(rem4 - rem2, rem5 + rem1)
-            g.DrawLine(Pens.Brown, rem4, rem5 - 2, rem4, 28)
+            markerX = x * (pvalue - 25) / -15 + 3 * x
+            slider(0) = New Point(markerX, markerY)
+            slider(1) = New Point(markerX + markerHalfWidth, markerY + markerLength)
+            slider(2) = New Point(markerX - markerHalfWidth, markerY + markerLength)
+            g.DrawLine(Pens.Brown, markerX, markerY - 2, markerX, 28)
         Else
             ' Below 0.010 the pointer becomes a right-pointing arrow ending at w.
-            rem4 = w - rem1
-            rem5 = 28 + h
-            slider(0) = New Point(rem4, rem5)
-            slider(1) = New Point(w, rem5 + rem2)
-            slider(2) = New Point(rem4, rem5 + 2 * rem2)
+            markerX = w - markerLength
+            slider(0) = New Point(markerX, markerY)
+            slider(1) = New Point(w, markerY + markerHalfWidth)
+            slider(2) = New Point(markerX, markerY + 2 * markerHalfWidth)
         End If
 
         If pvalue < 0 Then

@@ -25,7 +25,7 @@ Public Class SampleGraph
     ''' N - 1.
     ''' </summary>
     Public Sub SetSerie(ByVal y() As Double)
-        Dim i As Integer, temp1 As Double = 0
+        Dim i As Integer, SumSq As Double = 0
         N = y.GetUpperBound(0)
         Dim temp(N) As Double
 
@@ -42,11 +42,11 @@ Public Class SampleGraph
             Mean += temp(i) / N
         Next
         For i = 1 To N
-            temp1 += (temp(i) - Mean) ^ 2
+            SumSq += (temp(i) - Mean) ^ 2
         Next
         ' Sample standard deviation with an N - 1 divisor; the mean is built up as the sum of
         ' temp(i) / N.
-        SD = Math.Sqrt(temp1 / (N - 1))
+        SD = Math.Sqrt(SumSq / (N - 1))
 
         ' sort to establish the empirical function
         temp(0) = Double.NegativeInfinity
@@ -165,14 +165,6 @@ Public Class SampleGraph
                         ' 1/(1-p); for example, p = 0.90 gives T = 10 years.
                         SerieAR(i) = EmpiricalProbability(EPos, (i + 1), N)
                         SerieAR(i) = 1 / (1 - SerieAR(i))
-                    Next
-                    Dim SerieStd(N - 1) As Double
-                    For i = 0 To N - 1
-                        SerieStd(i) = -SerieOrdered(i)
-                    Next
-                    Array.Sort(SerieStd)
-                    For i = 0 To N - 1
-                        SerieStd(i) = -SerieStd(i)
                     Next
                     .XAxis.Title.Text = "Return period (years)"
                     .YAxis.Title.Text = "Q (m³/s)"

@@ -95,7 +95,7 @@ Public Class ctlFitDist
         Dim AuxStr2 As String
         Dim auxdouble As Double
         Dim k As Integer
-        Dim varEZero As Double
+        Dim NormalVariate As Double
         Dim m As Integer
         Dim Data() As Double
         Dim probPos As Double
@@ -156,7 +156,7 @@ Public Class ctlFitDist
         ' The confidence level becomes a two-sided normal critical value: 95 gives invcdf(0.025) ≈
         ' -1.96, and Abs turns it into 1.96. Combo items are strings, so CDbl converts them.
         Dim oNormal As New Normaldist(0, 1)
-        varEZero = Math.Abs(oNormal.invcdf((100 - auxdouble) / 200))
+        NormalVariate = Math.Abs(oNormal.invcdf((100 - auxdouble) / 200))
 
         ' The method index follows the combo order MOM=1, MMV=2, MML=3, the same codes used in
         ' FillFormGoodnessOfFit and RedrawGraph.
@@ -179,8 +179,8 @@ Public Class ctlFitDist
             dgQuantis.Rows.Item(m).Cells.Item(2).Value = FormatNumber2(dist.NotableQuantiles(k, 2, m + 1), False)
             ' The interval is quantile ± z times the standard error held in column 2 of
             ' NotableQuantiles. For example, Q = 500, SE = 40 and z = 1.96 give {421.6; 578.4}.
-            AuxStr1 = FormatNumber2(dist.NotableQuantiles(k, 1, m + 1) - varEZero * dist.NotableQuantiles(k, 2, m + 1), False)
-            AuxStr2 = FormatNumber2(dist.NotableQuantiles(k, 1, m + 1) + varEZero * dist.NotableQuantiles(k, 2, m + 1), False)
+            AuxStr1 = FormatNumber2(dist.NotableQuantiles(k, 1, m + 1) - NormalVariate * dist.NotableQuantiles(k, 2, m + 1), False)
+            AuxStr2 = FormatNumber2(dist.NotableQuantiles(k, 1, m + 1) + NormalVariate * dist.NotableQuantiles(k, 2, m + 1), False)
             dgQuantis.Rows.Item(m).Cells.Item(3).Value = "{" & AuxStr1 & "; " & AuxStr2 & "}"
 
         Next m
@@ -216,9 +216,9 @@ Public Class ctlFitDist
             ' the quantile and slots 6-10 hold the term scaled by z, both in cboPlotPosTable
             ' order.
             AuxStr1 = FormatNumber2(dist.ObservedQuantiles(k, cboPlotPosTable.SelectedIndex + 1, m + 1) _
-                - varEZero * dist.ObservedQuantiles(k, cboPlotPosTable.SelectedIndex + 6, m + 1), False)
+                - NormalVariate * dist.ObservedQuantiles(k, cboPlotPosTable.SelectedIndex + 6, m + 1), False)
             AuxStr2 = FormatNumber2(dist.ObservedQuantiles(k, cboPlotPosTable.SelectedIndex + 1, m + 1) _
-                + varEZero * dist.ObservedQuantiles(k, cboPlotPosTable.SelectedIndex + 6, m + 1), False)
+                + NormalVariate * dist.ObservedQuantiles(k, cboPlotPosTable.SelectedIndex + 6, m + 1), False)
             dgAF.Rows.Item(m).Cells.Item(5).Value = "{" & AuxStr1 & "; " & AuxStr2 & "}"
         Next m
 
@@ -230,7 +230,7 @@ Public Class ctlFitDist
     Public Sub FillFormGoodnessOfFit()
 
         Dim nameDist As String
-        Dim TypeDist As String
+        Dim methodName As String
         Dim dist As DistributionMOD.IDistribution
         Dim k As Integer
         Dim pvalue As Double
@@ -244,11 +244,11 @@ Public Class ctlFitDist
         End If
 
         nameDist = tvGoodnesOfFit.SelectedNode.Parent.Text
-        TypeDist = tvGoodnesOfFit.SelectedNode.Text
+        methodName = tvGoodnesOfFit.SelectedNode.Text
 
         dist = prj.myDistributions.ItemByName(nameDist)
         'Methods
-        Select Case TypeDist
+        Select Case methodName
             ' Node texts come only from FillTvDistribution, so one of these three cases always
             ' matches.
             Case "MOM"
@@ -593,11 +593,11 @@ Public Class ctlFitDist
             ' and the first three of those are the code. Dropping the last six characters removes
             ' " (MOM)" and leaves the distribution name, so method codes must stay three letters
             ' long.
-            Dim TypeDist As String = auxString.Substring(auxString.Length - 4).Substring(0, 3).Trim
+            Dim methodName As String = auxString.Substring(auxString.Length - 4).Substring(0, 3).Trim
             auxString = auxString.Substring(0, auxString.Length - 6)
             dist = prj.myDistributions.ItemByName(auxString)
 
-            Select Case TypeDist
+            Select Case methodName
                 Case "MOM"
                     estimAux = 1
                 Case "MMV"
@@ -609,15 +609,15 @@ Public Class ctlFitDist
             i = NotableRP.GetUpperBound(0)
             Dim xnotable(i - 1) As Double
             Dim ynotable(i - 1) As Double
-            Dim varUp(i - 1) As Double
-            Dim varDown(i - 1) As Double
+            Dim varLow(i - 1) As Double
+            Dim varHigh(i - 1) As Double
 
             For j = 0 To i - 1
                 xnotable(j) = NotableRP(j + 1)
                 ynotable(j) = dist.NotableQuantiles(estimAux, 1, j + 1)
                 If chkPlotIC.Checked And cboSignificanceLevel.SelectedIndex > -1 Then
-                    varUp(j) = dist.NotableQuantiles(estimAux, 1, j + 1) - NormalVariate * dist.NotableQuantiles(estimAux, 2, j + 1)
-                    varDown(j) = dist.NotableQuantiles(estimAux, 1, j + 1) + NormalVariate * dist.NotableQuantiles(estimAux, 2, j + 1)
+                    varLow(j) = dist.NotableQuantiles(estimAux, 1, j + 1) - NormalVariate * dist.NotableQuantiles(estimAux, 2, j + 1)
+                    varHigh(j) = dist.NotableQuantiles(estimAux, 1, j + 1) + NormalVariate * dist.NotableQuantiles(estimAux, 2, j + 1)
                 End If
             Next
 
@@ -633,27 +633,27 @@ Public Class ctlFitDist
 
             If chkPlotIC.Checked And cboSignificanceLevel.SelectedIndex > -1 Then
 
-                Dim plClUp As New PointPairList(xnotable, varUp)
-                Dim plClDown As New PointPairList(xnotable, varDown)
-                Dim liUp As LineItem
+                Dim plClLow As New PointPairList(xnotable, varLow)
+                Dim plClHigh As New PointPairList(xnotable, varHigh)
+                Dim liLow As LineItem
                 ' The empty label keeps this band line out of the legend, so each band has a
                 ' single legend entry.
-                liUp = myPane.AddCurve("", plClUp, myColors(k Mod 8 + 1))
-                Dim liDown As LineItem
-                liDown = myPane.AddCurve(lstUsedDist.Items(k) & " (" & cboSignificanceLevel.SelectedItem & "% IC)", plClDown, myColors(k Mod 8 + 1))
+                liLow = myPane.AddCurve("", plClLow, myColors(k Mod 8 + 1))
+                Dim liHigh As LineItem
+                liHigh = myPane.AddCurve(lstUsedDist.Items(k) & " (" & cboSignificanceLevel.SelectedItem & "% IC)", plClHigh, myColors(k Mod 8 + 1))
 
-                liUp.Line.Width = 1
-                liUp.Line.IsAntiAlias = True
-                liUp.Line.Style = DashStyle.Custom
-                liUp.Line.DashOn = 4
-                liUp.Line.DashOff = 4
-                liUp.Symbol.IsVisible = False
-                liDown.Line.Width = 1
-                liDown.Line.IsAntiAlias = True
-                liDown.Line.Style = DashStyle.Custom
-                liDown.Line.DashOn = 4
-                liDown.Line.DashOff = 4
-                liDown.Symbol.IsVisible = False
+                liLow.Line.Width = 1
+                liLow.Line.IsAntiAlias = True
+                liLow.Line.Style = DashStyle.Custom
+                liLow.Line.DashOn = 4
+                liLow.Line.DashOff = 4
+                liLow.Symbol.IsVisible = False
+                liHigh.Line.Width = 1
+                liHigh.Line.IsAntiAlias = True
+                liHigh.Line.Style = DashStyle.Custom
+                liHigh.Line.DashOn = 4
+                liHigh.Line.DashOff = 4
+                liHigh.Symbol.IsVisible = False
 
             End If
 
@@ -818,19 +818,19 @@ Public Class ctlFitDist
         ' n, which stays inside this bound; slot 0 and any unset slots are Nothing and come out as
         ' empty lines.
         Dim ListToExport(60 + NotableRP.GetUpperBound(0) + prj.myStats.n) As String
-        Dim letter As String = "------------------------------------------------------------------------"
-        Dim lineSize As Integer = letter.Length
+        Dim separator As String = "------------------------------------------------------------------------"
+        Dim lineSize As Integer = separator.Length
         Dim i As Integer
         Dim j As Integer
 
         ListToExport(1) = Space(GetIniCenter("- ALEA 2012 -", lineSize)) & "- ALEA 2012 -"
         ListToExport(2) = "File generated on: " & DateTime.Now.ToLongDateString & " - " & DateTime.Now.ToLongTimeString
-        ListToExport(3) = letter
+        ListToExport(3) = separator
         ListToExport(4) = ""
         ListToExport(5) = "Data file: " & prj.ProjFile
         ListToExport(6) = ""
         ListToExport(7) = Space(GetIniCenter("SAMPLE STATISTICS", lineSize)) & "SAMPLE STATISTICS"
-        ListToExport(8) = letter
+        ListToExport(8) = separator
         ListToExport(9) = ""
         ListToExport(10) = "Conventional statistics"
 
@@ -895,7 +895,7 @@ Public Class ctlFitDist
         j = j + 1
         ListToExport(j) = Space(GetIniCenter("PARAMETERS", lineSize)) & "PARAMETERS"
         j = j + 1
-        ListToExport(j) = letter
+        ListToExport(j) = separator
         j = j + 1
         ListToExport(j) = ""
         j = j + 1
@@ -911,7 +911,7 @@ Public Class ctlFitDist
         j = j + 1
         ListToExport(j) = Space(GetIniCenter("OBSERVED AND ESTIMATED QUANTILES", lineSize)) & "OBSERVED AND ESTIMATED QUANTILES"
         j = j + 1
-        ListToExport(j) = letter
+        ListToExport(j) = separator
         j = j + 1
         ListToExport(j) = ""
         j = j + 1
