@@ -29,8 +29,8 @@ Module dist_GEV
         ''' <summary>
         ''' Indexed as (row, method, value). Rows 1 to 5 hold the chi-squared results for the
         ''' interval methods chosen in PerformCalc, and row 1 also holds Kolmogorov-Smirnov. Methods
-        ''' are 1 MOM, 2 MMV and 3 MML. Values 1 and 2 are the K-S p-value and statistic; values 3
-        ''' to 5 are the chi-squared p-value, statistic and degrees of freedom. -1 means not
+        ''' are 1 MOM, 2 MMV and 3 MML. Values 1 and 2 are the K-S statistic and p-value; values 3
+        ''' to 5 are the chi-squared statistic, p-value and number of classes. -1 means not
         ''' available.
         ''' </summary>
         Private _GoodnessOfFit(5, 3, 5) As Double
@@ -373,7 +373,7 @@ Module dist_GEV
         Public Function CDF(ByVal x As Double, ByVal Parameters() As Double, Optional ByVal Method As DistributionMOD.IDistribution.EstimationMethod = DistributionMOD.IDistribution.EstimationMethod.MOM) As System.Double Implements DistributionMOD.IDistribution.CDF
             Const epsilon As Double = 0.000000000000001
             Dim Alpha, xi, k, y, T As Double
-            Dim tmp As Boolean = True
+            Dim IsValid As Boolean = True
 
             If Not VerifyParameters(Parameters) Then
                 CDF = -1
@@ -409,10 +409,10 @@ Module dist_GEV
                     End If
 
                     ' Flags are not updated for MOM, nor for callers of this overload that omit
-                    ' Method, since it defaults to MOM. tmp is always True, so a success leaves
+                    ' Method, since it defaults to MOM. IsValid is always True, so a success leaves
                     ' the flag as it was.
                     If Method <> DistributionMOD.IDistribution.EstimationMethod.MOM Then
-                        Me.StatusCDF(Method) = tmp And Me.StatusCDF(Method)
+                        Me.StatusCDF(Method) = IsValid And Me.StatusCDF(Method)
                     End If
 
 
@@ -437,7 +437,7 @@ Module dist_GEV
         Public Function PDF(ByVal x As Double, ByVal Parameters() As Double, Optional ByVal Method As DistributionMOD.IDistribution.EstimationMethod = DistributionMOD.IDistribution.EstimationMethod.MOM) As System.Double Implements DistributionMOD.IDistribution.PDF
             Const epsilon As Double = 0.000000000000001
             Dim Alpha, xi, k, y, T As Double
-            Dim tmp As Boolean = True
+            Dim IsValid As Boolean = True
 
             If Not VerifyParameters(Parameters) Then
                 PDF = -1
@@ -462,7 +462,7 @@ Module dist_GEV
                         End If
                     End If
                     If Method <> DistributionMOD.IDistribution.EstimationMethod.MOM Then
-                        Me.StatusPDF(Method) = tmp And Me.StatusPDF(Method)
+                        Me.StatusPDF(Method) = IsValid And Me.StatusPDF(Method)
                     End If
 
                     Return PDF
@@ -487,7 +487,7 @@ Module dist_GEV
         ''' </summary>
         Public Function QUA(ByVal prob As Double, ByVal Parameters() As Double, Optional ByVal Method As DistributionMOD.IDistribution.EstimationMethod = DistributionMOD.IDistribution.EstimationMethod.MOM) As System.Double Implements DistributionMOD.IDistribution.QUA
             Dim Alpha, xi, k, yk As Double
-            Dim tmp As Boolean = True
+            Dim IsValid As Boolean = True
 
             If Not VerifyParameters(Parameters) Then
                 QUA = -1
@@ -506,7 +506,7 @@ Module dist_GEV
                         ' Any other p outside (0, 1) gives -1.
                         If (prob <= 0.0 Or prob >= 1.0) Then
 10:                         If (prob = 0.0 And k < 0.0) Or (prob = 1.0 And k > 0.0) Then
-20:                             If Method <> DistributionMOD.IDistribution.EstimationMethod.MOM Then Me.StatusQUA(Method) = tmp And Me.StatusQUA(Method)
+20:                             If Method <> DistributionMOD.IDistribution.EstimationMethod.MOM Then Me.StatusQUA(Method) = IsValid And Me.StatusQUA(Method)
 
                                 QUA = Alpha + xi / k
                             Else
@@ -521,7 +521,7 @@ Module dist_GEV
                                 yk = (1 - Math.Exp(-k * yk)) / k
                             End If
 
-                            If Method <> DistributionMOD.IDistribution.EstimationMethod.MOM Then Me.StatusQUA(Method) = tmp And Me.StatusQUA(Method)
+                            If Method <> DistributionMOD.IDistribution.EstimationMethod.MOM Then Me.StatusQUA(Method) = IsValid And Me.StatusQUA(Method)
 
                             QUA = Alpha + xi * yk
                         End If
@@ -549,7 +549,7 @@ Module dist_GEV
         ''' </summary>
         Public Function FrequencyFactor(ByVal T As Double, ByVal Parameters() As Double, ByVal Stats As DistributionMOD.BasicStats, Optional ByVal Method As DistributionMOD.IDistribution.EstimationMethod = DistributionMOD.IDistribution.EstimationMethod.MOM) As System.Double Implements DistributionMOD.IDistribution.FrequencyFactor
             Dim k, signo, r1, r2, sd2, aux As Double
-            Dim tmp As Boolean = True
+            Dim IsValid As Boolean = True
 
             ' T must exceed 1; otherwise 1 - 1/T is not positive and the Log fails.
             If T <= 1 Then
@@ -573,7 +573,7 @@ Module dist_GEV
                         aux = -Math.Log(1 - 1 / T)
 
                         If Method <> DistributionMOD.IDistribution.EstimationMethod.MOM Then
-                            Me.StatusFRF(Method) = tmp And Me.StatusFRF(Method)
+                            Me.StatusFRF(Method) = IsValid And Me.StatusFRF(Method)
                         End If
 
                         Return signo * (r1 - aux ^ k) / sd2 ^ 0.5
@@ -603,7 +603,7 @@ Module dist_GEV
         Public Function StandardError(ByVal T As Double, ByVal Method As DistributionMOD.IDistribution.EstimationMethod, ByVal Parameters() As Double, ByVal Stats As DistributionMOD.BasicStats) As Double Implements DistributionMOD.IDistribution.StandardError
             Dim k, xi, signo, q, aux As Double
             Dim Varm2 As Double
-            Dim tmp As Boolean = True
+            Dim IsValid As Boolean = True
             If Not VerifyParameters(Parameters) Then
                 StandardError = -1
                 Me.StatusSER(Method) = False
@@ -874,9 +874,9 @@ Module dist_GEV
 
                 End Select
 
-                ' tmp is always True, so a success leaves the flag unchanged and an earlier
+                ' IsValid is always True, so a success leaves the flag unchanged and an earlier
                 ' failure stays recorded.
-                Me.StatusSER(Method) = tmp And Me.StatusSER(Method)
+                Me.StatusSER(Method) = IsValid And Me.StatusSER(Method)
                 StandardError = Math.Sqrt(Varm2)
 
             Catch ex As Exception
@@ -904,8 +904,8 @@ Module dist_GEV
             ReDim _NotableQuantiles(3, 2, nRP)
             Dim i, j As Integer
             Dim prob As Double
-            Dim testPValue, testStat As Double
-            Dim testDF As Integer
+            Dim StatTest, pValue As Double
+            Dim NumInt As Integer
 
             ' Index 0 of Globals.NotableRP is skipped. prob is the non-exceedance probability of
             ' the return period: T = 100 gives 0.99.
@@ -950,25 +950,25 @@ Module dist_GEV
             For i = 1 To 5
                 Select Case i
                     Case 1
-                        meth = CType(2, Histograma.Histograma.NumIntMeth)
+                        meth = Histograma.Histograma.NumIntMeth.Sturges
                     Case 2
-                        meth = CType(0, Histograma.Histograma.NumIntMeth)
+                        meth = Histograma.Histograma.NumIntMeth.Scott
                     Case 3
-                        meth = CType(1, Histograma.Histograma.NumIntMeth)
+                        meth = Histograma.Histograma.NumIntMeth.Freedman
                     Case 4
-                        meth = CType(4, Histograma.Histograma.NumIntMeth)
+                        meth = Histograma.Histograma.NumIntMeth.Knuth
                     Case 5
-                        meth = CType(3, Histograma.Histograma.NumIntMeth)
+                        meth = Histograma.Histograma.NumIntMeth.Shimazaki_Shinomoto
                 End Select
 
                 If Me.StatusPAR(DistributionMOD.IDistribution.EstimationMethod.MOM) Then
                     ' A test that throws writes -1 to all three slots for that row and method, so
                     ' no value from an earlier pass remains.
                     Try
-                        StatTests.ChiSquared(meth, Globals.prj.myStats.Data, Me, DistributionMOD.IDistribution.EstimationMethod.MOM, testStat, testPValue, testDF)
-                        _GoodnessOfFit(i, 1, 3) = testPValue
-                        _GoodnessOfFit(i, 1, 4) = testStat
-                        _GoodnessOfFit(i, 1, 5) = testDF
+                        StatTests.ChiSquared(meth, Globals.prj.myStats.Data, Me, DistributionMOD.IDistribution.EstimationMethod.MOM, pValue, StatTest, NumInt)
+                        _GoodnessOfFit(i, 1, 3) = StatTest
+                        _GoodnessOfFit(i, 1, 4) = pValue
+                        _GoodnessOfFit(i, 1, 5) = NumInt
                     Catch ex As Exception
                         _GoodnessOfFit(i, 1, 3) = -1
                         _GoodnessOfFit(i, 1, 4) = -1
@@ -982,10 +982,10 @@ Module dist_GEV
 
                 If Me.StatusPAR(DistributionMOD.IDistribution.EstimationMethod.MMV) Then
                     Try
-                        StatTests.ChiSquared(meth, Globals.prj.myStats.Data, Me, DistributionMOD.IDistribution.EstimationMethod.MMV, testStat, testPValue, testDF)
-                        _GoodnessOfFit(i, 2, 3) = testPValue
-                        _GoodnessOfFit(i, 2, 4) = testStat
-                        _GoodnessOfFit(i, 2, 5) = testDF
+                        StatTests.ChiSquared(meth, Globals.prj.myStats.Data, Me, DistributionMOD.IDistribution.EstimationMethod.MMV, pValue, StatTest, NumInt)
+                        _GoodnessOfFit(i, 2, 3) = StatTest
+                        _GoodnessOfFit(i, 2, 4) = pValue
+                        _GoodnessOfFit(i, 2, 5) = NumInt
                     Catch ex As Exception
                         _GoodnessOfFit(i, 2, 3) = -1
                         _GoodnessOfFit(i, 2, 4) = -1
@@ -999,10 +999,10 @@ Module dist_GEV
 
                 If Me.StatusPAR(DistributionMOD.IDistribution.EstimationMethod.MML) Then
                     Try
-                        StatTests.ChiSquared(meth, Globals.prj.myStats.Data, Me, DistributionMOD.IDistribution.EstimationMethod.MML, testStat, testPValue, testDF)
-                        _GoodnessOfFit(i, 3, 3) = testPValue
-                        _GoodnessOfFit(i, 3, 4) = testStat
-                        _GoodnessOfFit(i, 3, 5) = testDF
+                        StatTests.ChiSquared(meth, Globals.prj.myStats.Data, Me, DistributionMOD.IDistribution.EstimationMethod.MML, pValue, StatTest, NumInt)
+                        _GoodnessOfFit(i, 3, 3) = StatTest
+                        _GoodnessOfFit(i, 3, 4) = pValue
+                        _GoodnessOfFit(i, 3, 5) = NumInt
                     Catch ex As Exception
                         _GoodnessOfFit(i, 3, 3) = -1
                         _GoodnessOfFit(i, 3, 4) = -1
@@ -1019,9 +1019,9 @@ Module dist_GEV
             ' chi-squared results.
             If Me.StatusPAR(DistributionMOD.IDistribution.EstimationMethod.MOM) Then
                 Try
-                    StatTests.KolmogorovSmirnov(Globals.prj.myStats.Data, Me, DistributionMOD.IDistribution.EstimationMethod.MOM, testStat, testPValue)
-                    _GoodnessOfFit(1, 1, 1) = testPValue
-                    _GoodnessOfFit(1, 1, 2) = testStat
+                    StatTests.KolmogorovSmirnov(Globals.prj.myStats.Data, Me, DistributionMOD.IDistribution.EstimationMethod.MOM, pValue, StatTest)
+                    _GoodnessOfFit(1, 1, 1) = StatTest
+                    _GoodnessOfFit(1, 1, 2) = pValue
                 Catch ex As Exception
                     _GoodnessOfFit(1, 1, 1) = -1
                     _GoodnessOfFit(1, 1, 2) = -1
@@ -1033,9 +1033,9 @@ Module dist_GEV
 
             If Me.StatusPAR(DistributionMOD.IDistribution.EstimationMethod.MMV) Then
                 Try
-                    StatTests.KolmogorovSmirnov(Globals.prj.myStats.Data, Me, DistributionMOD.IDistribution.EstimationMethod.MMV, testStat, testPValue)
-                    _GoodnessOfFit(1, 2, 1) = testPValue
-                    _GoodnessOfFit(1, 2, 2) = testStat
+                    StatTests.KolmogorovSmirnov(Globals.prj.myStats.Data, Me, DistributionMOD.IDistribution.EstimationMethod.MMV, pValue, StatTest)
+                    _GoodnessOfFit(1, 2, 1) = StatTest
+                    _GoodnessOfFit(1, 2, 2) = pValue
                 Catch ex As Exception
                     _GoodnessOfFit(1, 2, 1) = -1
                     _GoodnessOfFit(1, 2, 2) = -1
@@ -1047,9 +1047,9 @@ Module dist_GEV
 
             If Me.StatusPAR(DistributionMOD.IDistribution.EstimationMethod.MML) Then
                 Try
-                    StatTests.KolmogorovSmirnov(Globals.prj.myStats.Data, Me, DistributionMOD.IDistribution.EstimationMethod.MML, testStat, testPValue)
-                    _GoodnessOfFit(1, 3, 1) = testPValue
-                    _GoodnessOfFit(1, 3, 2) = testStat
+                    StatTests.KolmogorovSmirnov(Globals.prj.myStats.Data, Me, DistributionMOD.IDistribution.EstimationMethod.MML, pValue, StatTest)
+                    _GoodnessOfFit(1, 3, 1) = StatTest
+                    _GoodnessOfFit(1, 3, 2) = pValue
                 Catch ex As Exception
                     _GoodnessOfFit(1, 3, 1) = -1
                     _GoodnessOfFit(1, 3, 2) = -1

@@ -384,7 +384,7 @@ Module dist_PE3
         ''' <remarks></remarks>
         Public Function CDF(x As Double, Parameters() As Double, Optional Method As EstimationMethod = EstimationMethod.MOM) As Double Implements IDistribution.CDF
 
-            Dim st As Boolean = True
+            Dim IsValid As Boolean = True
             Dim y As Double
             Dim v As Double
             Dim beta As Double
@@ -406,10 +406,10 @@ Module dist_PE3
                     Dim q As Double = 2 * t
                     v = 2 * beta
                     Dim chi2 As New ChisqDist(v)
-                    ' st is always True, so this line leaves the flag unchanged. Status flags are
+                    ' IsValid is always True, so this line leaves the flag unchanged. Status flags are
                     ' only ever cleared in this class; nothing sets them back to True after the
                     ' constructor.
-                    If Method <> EstimationMethod.MOM Then Me.StatusCDF(Method) = st And Me.StatusCDF(Method)
+                    If Method <> EstimationMethod.MOM Then Me.StatusCDF(Method) = IsValid And Me.StatusCDF(Method)
                     y = chi2.cdf(q)
                 Catch ex As Exception
                     y = -1
@@ -448,7 +448,7 @@ Module dist_PE3
         ''' <remarks></remarks>
         Public Function PDF(x As Double, Parameters() As Double, Optional Method As EstimationMethod = EstimationMethod.MOM) As Double Implements IDistribution.PDF
 
-            Dim st As Boolean = True
+            Dim IsValid As Boolean = True
             Dim y As Double
             Dim beta As Double
             Dim q As Double
@@ -465,7 +465,7 @@ Module dist_PE3
                     ' q is the distance from gama in units of alpha; there is no mass below gama,
                     ' where q is negative, so the density there is 0.
                     q = (x - gama) / alpha
-                    If Method <> EstimationMethod.MOM Then Me.StatusPDF(Method) = st And Me.StatusPDF(Method)
+                    If Method <> EstimationMethod.MOM Then Me.StatusPDF(Method) = IsValid And Me.StatusPDF(Method)
                     ' This is the three-parameter gamma density q^(beta-1)·e^(-q) /
                     ' (alpha·Γ(beta)).
                     If q < 0 Then
@@ -508,7 +508,7 @@ Module dist_PE3
         ''' <remarks></remarks>
         Public Function QUA(prob As Double, Parameters() As Double, Optional Method As EstimationMethod = EstimationMethod.MOM) As Double Implements IDistribution.QUA
 
-            Dim st As Boolean = True
+            Dim IsValid As Boolean = True
             Dim alpha As Double
             Dim beta As Double
             Dim gama As Double
@@ -524,7 +524,7 @@ Module dist_PE3
                     beta = Parameters(2)
                     gama = Parameters(3)
                     Dim G As New GammaFunction
-                    If Method <> EstimationMethod.MOM Then Me.StatusQUA(Method) = st And Me.StatusQUA(Method)
+                    If Method <> EstimationMethod.MOM Then Me.StatusQUA(Method) = IsValid And Me.StatusQUA(Method)
                     ' The standard quantile of shape beta is scaled by alpha and shifted by gama,
                     ' inverting the mapping used in CDF.
                     y = (alpha * G.invgammp(prob, beta)) + gama
@@ -565,7 +565,7 @@ Module dist_PE3
         ''' <remarks></remarks>
         Public Function FrequencyFactor(T As Double, Parameters() As Double, Stats As BasicStats, Optional Method As EstimationMethod = EstimationMethod.MOM) As Double Implements IDistribution.FrequencyFactor
 
-            Dim st As Boolean = True
+            Dim IsValid As Boolean = True
             Dim At As Double
             Dim K As Double
             Dim W As Double
@@ -610,7 +610,7 @@ Module dist_PE3
                                 (At * (ZZ ^ 4)) + _
                                 ((1 / 3) * (ZZ ^ 5))
                         ' frf
-                        If Method <> EstimationMethod.MOM Then Me.StatusFRF(Method) = st And Me.StatusFRF(Method)
+                        If Method <> EstimationMethod.MOM Then Me.StatusFRF(Method) = IsValid And Me.StatusFRF(Method)
 
                         If W < 0 Then
 
@@ -661,7 +661,7 @@ Module dist_PE3
         ''' <remarks></remarks>
         Public Function StandardError(T As Double, Method As EstimationMethod, Parameters() As Double, Stats As BasicStats) As Double Implements IDistribution.StandardError
 
-            Dim st As Boolean = True
+            Dim IsValid As Boolean = True
             Dim FrequencyFactor As Double
             Dim dKdG As Double
             Dim alpha As Double
@@ -767,7 +767,7 @@ Module dist_PE3
                                 y = Math.Sqrt(VarV)
 
                         End Select
-                        Me.StatusSER(Method) = st And Me.StatusSER(Method)
+                        Me.StatusSER(Method) = IsValid And Me.StatusSER(Method)
 
                     Catch ex As Exception
                         y = -1
@@ -795,27 +795,26 @@ Module dist_PE3
 
             ' resetar a matriz de notable quantiles por causa do ReDim
             ' De notar: o indice vai de 1 a m -> elemento 0 não é utilizado
-            Dim F(2) As Double
+            Dim F As Double
             ' The array is resized on every call, so its last dimension always matches NotableRP.
             ' The first index is 1 for MOM, 2 for MMV and 3 for MML, with 0 unused.
             ReDim Me._NotableQuantiles(3, 2, m)
             For i As Integer = 1 To m
-                ' F(0) = 1 - 1/T is the non-exceedance probability; T = 100 gives 0.99. Only F(0)
-                ' is used.
-                F(0) = 1 - (1 / Globals.NotableRP(i)) ' calculo da probabilidade correspondente
+                ' F = 1 - 1/T is the non-exceedance probability; T = 100 gives 0.99.
+                F = 1 - (1 / Globals.NotableRP(i)) ' calculo da probabilidade correspondente
                 ' parâmetros MOM
                 If Me.StatusPAR(EstimationMethod.MOM) Then
-                    Me._NotableQuantiles(1, 1, i) = Me.QUA(F(0), EstimationMethod.MOM)
+                    Me._NotableQuantiles(1, 1, i) = Me.QUA(F, EstimationMethod.MOM)
                     Me._NotableQuantiles(1, 2, i) = Me.StandardError(Globals.NotableRP(i), EstimationMethod.MOM, st)
                 End If
                 ' parâmetros MMV
                 If Me.StatusPAR(EstimationMethod.MMV) Then
-                    Me._NotableQuantiles(2, 1, i) = Me.QUA(F(0), EstimationMethod.MMV)
+                    Me._NotableQuantiles(2, 1, i) = Me.QUA(F, EstimationMethod.MMV)
                     Me._NotableQuantiles(2, 2, i) = Me.StandardError(Globals.NotableRP(i), EstimationMethod.MMV, st)
                 End If
                 ' parâmetros MML
                 If Me.StatusPAR(EstimationMethod.MML) Then
-                    Me._NotableQuantiles(3, 1, i) = Me.QUA(F(0), EstimationMethod.MML)
+                    Me._NotableQuantiles(3, 1, i) = Me.QUA(F, EstimationMethod.MML)
                     Me._NotableQuantiles(3, 2, i) = Me.StandardError(Globals.NotableRP(i), EstimationMethod.MML, st)
                 End If
             Next
@@ -830,30 +829,30 @@ Module dist_PE3
                     ' EmpiricalProbability is used as an exceedance probability p: F is its
                     ' complement and the return period is 1/p. For example, p = 0.05 gives F =
                     ' 0.95 and T = 20.
-                    F(0) = 1 - Globals.EmpiricalProbability(j, i, n)
+                    F = 1 - Globals.EmpiricalProbability(j, i, n)
                     ' parâmetros MOM
                     If Me.StatusPAR(EstimationMethod.MOM) Then
-                        Me._ObservedQuantiles(1, j + 1, i) = Me.QUA(F(0), EstimationMethod.MOM)
-                        Me._ObservedQuantiles(1, j + 6, i) = Me.StandardError(1 / (1 - F(0)), EstimationMethod.MOM, st)
+                        Me._ObservedQuantiles(1, j + 1, i) = Me.QUA(F, EstimationMethod.MOM)
+                        Me._ObservedQuantiles(1, j + 6, i) = Me.StandardError(1 / (1 - F), EstimationMethod.MOM, st)
                     End If
                     ' parâmetros MMV
                     If Me.StatusPAR(EstimationMethod.MMV) Then
-                        Me._ObservedQuantiles(2, j + 1, i) = Me.QUA(F(0), EstimationMethod.MMV)
-                        Me._ObservedQuantiles(2, j + 6, i) = Me.StandardError(1 / (1 - F(0)), EstimationMethod.MMV, st)
+                        Me._ObservedQuantiles(2, j + 1, i) = Me.QUA(F, EstimationMethod.MMV)
+                        Me._ObservedQuantiles(2, j + 6, i) = Me.StandardError(1 / (1 - F), EstimationMethod.MMV, st)
                     End If
                     ' parâmetros MML
                     If Me.StatusPAR(EstimationMethod.MML) Then
-                        Me._ObservedQuantiles(3, j + 1, i) = Me.QUA(F(0), EstimationMethod.MML)
-                        Me._ObservedQuantiles(3, j + 6, i) = Me.StandardError(1 / (1 - F(0)), EstimationMethod.MML, st)
+                        Me._ObservedQuantiles(3, j + 1, i) = Me.QUA(F, EstimationMethod.MML)
+                        Me._ObservedQuantiles(3, j + 6, i) = Me.StandardError(1 / (1 - F), EstimationMethod.MML, st)
                     End If
                 Next
             Next
 
 
             ' Goodness-of-fit
-            Dim c As Double
-            Dim tal As Integer
-            Dim DOF As Double
+            Dim StatTest As Double
+            Dim NumInt As Integer
+            Dim pValue As Double
             ' Loop em i em relação aos vários tipos de metodos de 
             ' intervalo de classe
             For i As Integer = 1 To 5
@@ -877,10 +876,10 @@ Module dist_PE3
 
                         ' The tests read prj.myStats.Data rather than st, so both must describe
                         ' the same sample.
-                        StatTests.ChiSquared(_numInt, prj.myStats.Data, Me, EstimationMethod.MOM, DOF, c, tal)
-                        Me._GoodnessOfFit(i, 1, 3) = c
-                        Me._GoodnessOfFit(i, 1, 4) = DOF
-                        Me._GoodnessOfFit(i, 1, 5) = tal
+                        StatTests.ChiSquared(_numInt, prj.myStats.Data, Me, EstimationMethod.MOM, pValue, StatTest, NumInt)
+                        Me._GoodnessOfFit(i, 1, 3) = StatTest
+                        Me._GoodnessOfFit(i, 1, 4) = pValue
+                        Me._GoodnessOfFit(i, 1, 5) = NumInt
                     Catch ex As Exception
                         ' Every failure or invalid fit writes -1 to all three chi-square slots.
                         ' _GoodnessOfFit is never resized, so this keeps results from an earlier
@@ -897,10 +896,10 @@ Module dist_PE3
                 ' parâmetros MMV
                 If Me.StatusPAR(EstimationMethod.MMV) Then
                     Try
-                        StatTests.ChiSquared(_numInt, prj.myStats.Data, Me, EstimationMethod.MMV, DOF, c, tal)
-                        Me._GoodnessOfFit(i, 2, 3) = c
-                        Me._GoodnessOfFit(i, 2, 4) = DOF
-                        Me._GoodnessOfFit(i, 2, 5) = tal
+                        StatTests.ChiSquared(_numInt, prj.myStats.Data, Me, EstimationMethod.MMV, pValue, StatTest, NumInt)
+                        Me._GoodnessOfFit(i, 2, 3) = StatTest
+                        Me._GoodnessOfFit(i, 2, 4) = pValue
+                        Me._GoodnessOfFit(i, 2, 5) = NumInt
                     Catch ex As Exception
                         Me._GoodnessOfFit(i, 2, 3) = -1
                         Me._GoodnessOfFit(i, 2, 4) = -1
@@ -914,10 +913,10 @@ Module dist_PE3
                 ' parâmetros MML
                 If Me.StatusPAR(EstimationMethod.MML) Then
                     Try
-                        StatTests.ChiSquared(_numInt, prj.myStats.Data, Me, EstimationMethod.MML, DOF, c, tal)
-                        Me._GoodnessOfFit(i, 3, 3) = c
-                        Me._GoodnessOfFit(i, 3, 4) = DOF
-                        Me._GoodnessOfFit(i, 3, 5) = tal
+                        StatTests.ChiSquared(_numInt, prj.myStats.Data, Me, EstimationMethod.MML, pValue, StatTest, NumInt)
+                        Me._GoodnessOfFit(i, 3, 3) = StatTest
+                        Me._GoodnessOfFit(i, 3, 4) = pValue
+                        Me._GoodnessOfFit(i, 3, 5) = NumInt
                     Catch ex As Exception
                         Me._GoodnessOfFit(i, 3, 3) = -1
                         Me._GoodnessOfFit(i, 3, 4) = -1
@@ -935,9 +934,9 @@ Module dist_PE3
                 Try
                     ' Kolmogorov-Smirnov results go only into the first row of the interval-method
                     ' index, slots 1-2. Slots 3-5 of that row belong to the chi-square pass.
-                    StatTests.KolmogorovSmirnov(prj.myStats.Data, Me, EstimationMethod.MOM, DOF, c)
-                    Me._GoodnessOfFit(1, 1, 1) = c
-                    Me._GoodnessOfFit(1, 1, 2) = DOF
+                    StatTests.KolmogorovSmirnov(prj.myStats.Data, Me, EstimationMethod.MOM, pValue, StatTest)
+                    Me._GoodnessOfFit(1, 1, 1) = StatTest
+                    Me._GoodnessOfFit(1, 1, 2) = pValue
                 Catch ex As Exception
                     Me._GoodnessOfFit(1, 1, 1) = -1
                     Me._GoodnessOfFit(1, 1, 2) = -1
@@ -950,9 +949,9 @@ Module dist_PE3
             ' parâmetros MMV
             If Me.StatusPAR(EstimationMethod.MMV) Then
                 Try
-                    StatTests.KolmogorovSmirnov(prj.myStats.Data, Me, EstimationMethod.MMV, DOF, c)
-                    Me._GoodnessOfFit(1, 2, 1) = c
-                    Me._GoodnessOfFit(1, 2, 2) = DOF
+                    StatTests.KolmogorovSmirnov(prj.myStats.Data, Me, EstimationMethod.MMV, pValue, StatTest)
+                    Me._GoodnessOfFit(1, 2, 1) = StatTest
+                    Me._GoodnessOfFit(1, 2, 2) = pValue
                 Catch ex As Exception
                     Me._GoodnessOfFit(1, 2, 1) = -1
                     Me._GoodnessOfFit(1, 2, 2) = -1
@@ -965,9 +964,9 @@ Module dist_PE3
             ' parâmetros MML
             If Me.StatusPAR(EstimationMethod.MML) Then
                 Try
-                    StatTests.KolmogorovSmirnov(prj.myStats.Data, Me, EstimationMethod.MML, DOF, c)
-                    Me._GoodnessOfFit(1, 3, 1) = c
-                    Me._GoodnessOfFit(1, 3, 2) = DOF
+                    StatTests.KolmogorovSmirnov(prj.myStats.Data, Me, EstimationMethod.MML, pValue, StatTest)
+                    Me._GoodnessOfFit(1, 3, 1) = StatTest
+                    Me._GoodnessOfFit(1, 3, 2) = pValue
                 Catch ex As Exception
                     Me._GoodnessOfFit(1, 3, 1) = -1
                     Me._GoodnessOfFit(1, 3, 2) = -1

@@ -527,9 +527,9 @@ jump:       Return output
             Dim n As Integer = st.n
             Dim i, j As Integer
             Dim p As Double
-            Dim x2 As Double
-            Dim alpha As Double
-            Dim gl As Integer
+            Dim StatTest As Double
+            Dim pValue As Double
+            Dim NumInt As Integer
 
             'Calculate the parameters
             Me.CalculateParameters(st)
@@ -603,14 +603,14 @@ jump:       Return output
                     Try
                         ' The series is read from prj.myStats.Data, not from st. Both must hold
                         ' the same sample for the test to match the fitted parameters. The local
-                        ' alpha, x2 and gl receive the outputs and are reused by every later test
-                        ' call.
-                        StatTests.ChiSquared(method, prj.myStats.Data, Me, DistributionMOD.IDistribution.EstimationMethod.MOM, alpha, x2, gl)
-                        ' Column 3 holds the statistic, column 4 holds alpha, and column 5 holds
-                        ' gl.
-                        Me._GoodnessOfFit(j, 1, 3) = x2
-                        Me._GoodnessOfFit(j, 1, 4) = alpha
-                        Me._GoodnessOfFit(j, 1, 5) = gl
+                        ' pValue, StatTest and NumInt receive the outputs and are reused by every
+                        ' later test call.
+                        StatTests.ChiSquared(method, prj.myStats.Data, Me, DistributionMOD.IDistribution.EstimationMethod.MOM, pValue, StatTest, NumInt)
+                        ' Column 3 holds the statistic, column 4 the p-value, and column 5 the
+                        ' number of classes.
+                        Me._GoodnessOfFit(j, 1, 3) = StatTest
+                        Me._GoodnessOfFit(j, 1, 4) = pValue
+                        Me._GoodnessOfFit(j, 1, 5) = NumInt
                     Catch ex As Exception
                         ' -1 is stored in all three columns, so a failed test cannot be mistaken
                         ' for a result.
@@ -626,10 +626,10 @@ jump:       Return output
                 'MMV
                 If Me.StatusPAR(DistributionMOD.IDistribution.EstimationMethod.MMV) = True Then
                     Try
-                        StatTests.ChiSquared(method, prj.myStats.Data, Me, DistributionMOD.IDistribution.EstimationMethod.MMV, alpha, x2, gl)
-                        Me._GoodnessOfFit(j, 2, 3) = x2
-                        Me._GoodnessOfFit(j, 2, 4) = alpha
-                        Me._GoodnessOfFit(j, 2, 5) = gl
+                        StatTests.ChiSquared(method, prj.myStats.Data, Me, DistributionMOD.IDistribution.EstimationMethod.MMV, pValue, StatTest, NumInt)
+                        Me._GoodnessOfFit(j, 2, 3) = StatTest
+                        Me._GoodnessOfFit(j, 2, 4) = pValue
+                        Me._GoodnessOfFit(j, 2, 5) = NumInt
                     Catch ex As Exception
                         Me._GoodnessOfFit(j, 2, 3) = -1.0#
                         Me._GoodnessOfFit(j, 2, 4) = -1.0#
@@ -644,10 +644,10 @@ jump:       Return output
                 'MML
                 If Me.StatusPAR(DistributionMOD.IDistribution.EstimationMethod.MML) = True Then
                     Try
-                        StatTests.ChiSquared(method, prj.myStats.Data, Me, DistributionMOD.IDistribution.EstimationMethod.MML, alpha, x2, gl)
-                        Me._GoodnessOfFit(j, 3, 3) = x2
-                        Me._GoodnessOfFit(j, 3, 4) = alpha
-                        Me._GoodnessOfFit(j, 3, 5) = gl
+                        StatTests.ChiSquared(method, prj.myStats.Data, Me, DistributionMOD.IDistribution.EstimationMethod.MML, pValue, StatTest, NumInt)
+                        Me._GoodnessOfFit(j, 3, 3) = StatTest
+                        Me._GoodnessOfFit(j, 3, 4) = pValue
+                        Me._GoodnessOfFit(j, 3, 5) = NumInt
                     Catch ex As Exception
                         Me._GoodnessOfFit(j, 3, 3) = -1.0#
                         Me._GoodnessOfFit(j, 3, 4) = -1.0#
@@ -665,11 +665,12 @@ jump:       Return output
             'Kolmogorov-Smirnov test
             'MOM
             If Me.StatusPAR(DistributionMOD.IDistribution.EstimationMethod.MOM) = True Then
-                ' The Kolmogorov-Smirnov results go only in row 1, columns 1 (x2) and 2 (alpha).
+                ' The Kolmogorov-Smirnov results go only in row 1, columns 1 (statistic) and 2
+                ' (p-value).
                 Try
-                    StatTests.KolmogorovSmirnov(prj.myStats.Data, Me, DistributionMOD.IDistribution.EstimationMethod.MOM, alpha, x2)
-                    Me._GoodnessOfFit(1, 1, 1) = x2
-                    Me._GoodnessOfFit(1, 1, 2) = alpha
+                    StatTests.KolmogorovSmirnov(prj.myStats.Data, Me, DistributionMOD.IDistribution.EstimationMethod.MOM, pValue, StatTest)
+                    Me._GoodnessOfFit(1, 1, 1) = StatTest
+                    Me._GoodnessOfFit(1, 1, 2) = pValue
                 Catch ex As Exception
                     Me._GoodnessOfFit(1, 1, 1) = -1.0#
                     Me._GoodnessOfFit(1, 1, 2) = -1.0#
@@ -681,9 +682,9 @@ jump:       Return output
             'MMV
             If Me.StatusPAR(DistributionMOD.IDistribution.EstimationMethod.MMV) = True Then
                 Try
-                    StatTests.KolmogorovSmirnov(prj.myStats.Data, Me, DistributionMOD.IDistribution.EstimationMethod.MMV, alpha, x2)
-                    Me._GoodnessOfFit(1, 2, 1) = x2
-                    Me._GoodnessOfFit(1, 2, 2) = alpha
+                    StatTests.KolmogorovSmirnov(prj.myStats.Data, Me, DistributionMOD.IDistribution.EstimationMethod.MMV, pValue, StatTest)
+                    Me._GoodnessOfFit(1, 2, 1) = StatTest
+                    Me._GoodnessOfFit(1, 2, 2) = pValue
                 Catch ex As Exception
                     Me._GoodnessOfFit(1, 2, 1) = -1.0#
                     Me._GoodnessOfFit(1, 2, 2) = -1.0#
@@ -695,9 +696,9 @@ jump:       Return output
             'MML
             If Me.StatusPAR(DistributionMOD.IDistribution.EstimationMethod.MML) = True Then
                 Try
-                    StatTests.KolmogorovSmirnov(prj.myStats.Data, Me, DistributionMOD.IDistribution.EstimationMethod.MML, alpha, x2)
-                    Me._GoodnessOfFit(1, 3, 1) = x2
-                    Me._GoodnessOfFit(1, 3, 2) = alpha
+                    StatTests.KolmogorovSmirnov(prj.myStats.Data, Me, DistributionMOD.IDistribution.EstimationMethod.MML, pValue, StatTest)
+                    Me._GoodnessOfFit(1, 3, 1) = StatTest
+                    Me._GoodnessOfFit(1, 3, 2) = pValue
                 Catch ex As Exception
                     Me._GoodnessOfFit(1, 3, 1) = -1.0#
                     Me._GoodnessOfFit(1, 3, 2) = -1.0#

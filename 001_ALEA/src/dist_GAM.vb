@@ -457,14 +457,14 @@ Module dist_GAM
         ''' <param name="Method">Método de Estimación de Parámetros</param>
         ''' <returns>Probabilidad de No Excedencia</returns>
         Public Function CDF(ByVal x As Double, ByVal Parameters() As Double, Optional ByVal Method As DistributionMOD.IDistribution.EstimationMethod = DistributionMOD.IDistribution.EstimationMethod.MOM) As Double Implements DistributionMOD.IDistribution.CDF
-            Dim CDFvalue As Boolean = True
+            Dim IsValid As Boolean = True
             If Not VerifyParameters(Parameters) Then
                 ' -1 is the failure value for CDF, PDF, QUA, FrequencyFactor and StandardError.
                 ' Callers tell it apart by checking the matching status flag.
                 CDF = -1
-                ' A Method of 0 leaves every status flag untouched, so such calls evaluate the
+                ' A MOM Method leaves every status flag untouched, so such calls evaluate the
                 ' given parameters without marking any estimator.
-                If Method <> 0 Then
+                If Method <> EstimationMethod.MOM Then
                     StatusCDF(Method) = False
                 End If
             Else
@@ -478,16 +478,16 @@ Module dist_GAM
                     Dim StandardX As Double = (2.0# * x) / alpha
                     Dim gdof As Double = 2 * beta
                     Dim ChisquareDistribution As New GammaBeta.ChisqDist(gdof)
-                    If Method <> 0 Then
+                    If Method <> EstimationMethod.MOM Then
                         ' Success is ANDed into the existing flag, so one failure for a method
                         ' stays recorded. In this class only the constructor sets these flags back
                         ' to True.
-                        StatusCDF(Method) = CDFvalue And StatusCDF(Method)
+                        StatusCDF(Method) = IsValid And StatusCDF(Method)
                     End If
                     Return ChisquareDistribution.cdf(StandardX)
                 Catch ex As Exception
                     CDF = -1
-                    If Method <> 0 Then
+                    If Method <> EstimationMethod.MOM Then
                         StatusCDF(Method) = False
                     End If
                 End Try
@@ -513,18 +513,18 @@ Module dist_GAM
         ''' <param name="Method">Método de Estimación de Parámetros</param>
         ''' <returns>F(x) Función de densidad de probabilidad</returns>
         Public Function PDF(ByVal x As Double, ByVal Parameters() As Double, Optional ByVal Method As DistributionMOD.IDistribution.EstimationMethod = DistributionMOD.IDistribution.EstimationMethod.MOM) As Double Implements DistributionMOD.IDistribution.PDF
-            Dim PDFvalue As Boolean = True
+            Dim IsValid As Boolean = True
             If Not VerifyParameters(Parameters) Then
                 PDF = -1
-                If Method <> 0 Then
+                If Method <> EstimationMethod.MOM Then
                     StatusPDF(Method) = False
                 End If
             Else
                 Try
                     Dim alpha As Double = Parameters(1)
                     Dim beta As Double = Parameters(2)
-                    If Method <> 0 Then
-                        StatusPDF(Method) = PDFvalue And StatusPDF(Method)
+                    If Method <> EstimationMethod.MOM Then
+                        StatusPDF(Method) = IsValid And StatusPDF(Method)
                     End If
                     ' The density is x^(beta-1)·e^(-x/alpha) / (alpha^beta·Gamma(beta)), with
                     ' Gamma(beta) rebuilt as the exponential of gammln's log-gamma. Double
@@ -534,7 +534,7 @@ Module dist_GAM
                     Return 1.0# / (alpha ^ beta) * (1.0# / System.Math.Exp(GammaBeta.gammln(beta))) * (x ^ (beta - 1.0#)) * System.Math.Exp(-x / alpha)
                 Catch ex As Exception
                     PDF = -1
-                    If Method <> 0 Then
+                    If Method <> EstimationMethod.MOM Then
                         StatusPDF(Method) = False
                     End If
                 End Try
@@ -560,11 +560,11 @@ Module dist_GAM
         ''' <param name="Method">Método de Estimación de Parámetros</param>
         ''' <returns>Cuantil dada su probabilidad de No Excedencia</returns>
         Public Function QUA(ByVal prob As Double, ByVal Parameters() As Double, Optional ByVal Method As DistributionMOD.IDistribution.EstimationMethod = DistributionMOD.IDistribution.EstimationMethod.MOM) As Double Implements DistributionMOD.IDistribution.QUA
-            Dim QUAvalue As Boolean = True
+            Dim IsValid As Boolean = True
 
             If Not VerifyParameters(Parameters) Then
                 QUA = -1
-                If Method <> 0 Then
+                If Method <> EstimationMethod.MOM Then
                     StatusQUA(Method) = False
                 End If
             Else
@@ -572,8 +572,8 @@ Module dist_GAM
                     Dim alpha As Double = Parameters(1)
                     Dim beta As Double = Parameters(2)
                     Dim GammaDistribution As New GammaBeta.GammaFunction
-                    If Method <> 0 Then
-                        StatusQUA(Method) = QUAvalue And StatusQUA(Method)
+                    If Method <> EstimationMethod.MOM Then
+                        StatusQUA(Method) = IsValid And StatusQUA(Method)
                     End If
                     ' invgammp inverts the unit-scale Gamma CDF with shape beta, and multiplying
                     ' by alpha restores the scale. prob is a non-exceedance probability, as
@@ -581,7 +581,7 @@ Module dist_GAM
                     Return alpha * GammaDistribution.invgammp(prob, beta)
                 Catch ex As Exception
                     QUA = -1
-                    If Method <> 0 Then
+                    If Method <> EstimationMethod.MOM Then
                         StatusQUA(Method) = False
                     End If
                 End Try
@@ -608,18 +608,18 @@ Module dist_GAM
         ''' <param name="Method">Método de estimación: MOM, MML, MMV</param>
         ''' <returns>Factor de frecuencia KT</returns>
         Public Function FrequencyFactor(ByVal T As Double, ByVal Parameters() As Double, ByVal Stats As DistributionMOD.BasicStats, Optional ByVal Method As DistributionMOD.IDistribution.EstimationMethod = DistributionMOD.IDistribution.EstimationMethod.MOM) As Double Implements DistributionMOD.IDistribution.FrequencyFactor
-            Dim StatusFRFValue As Boolean = True
+            Dim IsValid As Boolean = True
 
             ' T must exceed 1 so that P = 1 - 1/T lies strictly between 0 and 1, where the inverse
             ' normal CDF is defined. T = 1 would give P = 0.
             If T <= 1.0# Then
                 FrequencyFactor = -1
-                If Method <> 0 Then
+                If Method <> EstimationMethod.MOM Then
                     StatusFRF(Method) = False
                 End If
             ElseIf Not VerifyParameters(Parameters) Then
                 FrequencyFactor = -1
-                If Method <> 0 Then
+                If Method <> EstimationMethod.MOM Then
                     StatusFRF(Method) = False
                 End If
             Else
@@ -645,8 +645,8 @@ Module dist_GAM
                     ' into the frequency factor of a skewed variable. Example: beta = 4 gives Cs =
                     ' 1, and T = 100 gives P = 0.99, yT ≈ 2.326 and kT ≈ 3.03.
                     kT = yT + ((yT ^ 2.0#) - 1.0#) * g6 + (1.0# / 3.0#) * ((yT ^ 3.0#) - 6.0# * yT) * (g6 ^ 2.0#) - ((yT ^ 2.0#) - 1.0#) * (g6 ^ 3.0#) + yT * (g6 ^ 4.0#) + (1.0# / 3.0#) * (g6 ^ 5.0#)
-                    If Method <> 0 Then
-                        StatusFRF(Method) = StatusFRFValue And StatusFRF(Method)
+                    If Method <> EstimationMethod.MOM Then
+                        StatusFRF(Method) = IsValid And StatusFRF(Method)
                     End If
                     If Cs < 0.0# Then
                         Return -Cs * kT
@@ -654,7 +654,7 @@ Module dist_GAM
                     Return kT
                 Catch ex As Exception
                     FrequencyFactor = -1
-                    If Method <> 0 Then
+                    If Method <> EstimationMethod.MOM Then
                         StatusFRF(Method) = False
                     End If
                 End Try
@@ -681,7 +681,7 @@ Module dist_GAM
         ''' <param name="Stats">Estadísticos</param>
         ''' <returns>SE del cuantil XT</returns>
         Public Function StandardError(ByVal T As Double, ByVal Method As DistributionMOD.IDistribution.EstimationMethod, ByVal Parameters() As Double, ByVal Stats As DistributionMOD.BasicStats) As Double Implements DistributionMOD.IDistribution.StandardError
-            Dim StatusSERValue As Boolean = True
+            Dim IsValid As Boolean = True
 
             If Not VerifyParameters(Parameters) Then
                 StandardError = -1
@@ -708,7 +708,7 @@ Module dist_GAM
                         Case DistributionMOD.IDistribution.EstimationMethod.MOM
                             Dim CV As Double = Stats.CV
                             VarCorFac = ((1.0# + (kT * CV)) ^ 2.0#) + 0.5 * (1.0# + (CV * CV)) * (kT + (2.0# * CV * dKT)) ^ 2.0#
-                            StatusSER(Method) = StatusSERValue And StatusSER(Method)
+                            StatusSER(Method) = IsValid And StatusSER(Method)
                             Return Math.Sqrt((Var * VarCorFac) / Stats.n)
 
                         Case DistributionMOD.IDistribution.EstimationMethod.MML
@@ -729,7 +729,7 @@ Module dist_GAM
                             Dim t3 As Double = (dKT * dKT) / (beta * beta)
                             Dim t4 As Double = (z * kT * dKT) / (beta * Math.Sqrt(beta))
                             VarCorFac = (m * ((p * t1) + t2 + t3 + t4))
-                            StatusSER(Method) = StatusSERValue And StatusSER(Method)
+                            StatusSER(Method) = IsValid And StatusSER(Method)
                             Return Math.Sqrt((Var * VarCorFac) / Stats.n)
                     End Select
                 Catch ex As Exception
@@ -749,13 +749,12 @@ Module dist_GAM
             'para T
             '------------------------------
             Dim n As Integer
-            Dim NumberOfStations As Integer
             Dim k As Integer
             Dim j As Integer
             Dim NP As Double
-            Dim ChiSq As Double
-            Dim ChiGr As Integer
-            Dim D As Double
+            Dim StatTest As Double
+            Dim NumInt As Integer
+            Dim pValue As Double
             Dim IntMethodChi2 As Histograma.Histograma.NumIntMeth
             Dim NotableRPFirst As Integer
             Dim NotableRPEnd As Integer = Globals.NotableRP.GetUpperBound(0)
@@ -791,11 +790,10 @@ Module dist_GAM
             '------------------------------
             'para XT 
             '------------------------------
-            NumberOfStations = NAll
             ' The second index holds quantiles in slots 1-5 for j = 0..4 and their standard errors
             ' in slots 6-10. The third index is the rank n, from 1 to the sample size.
-            ReDim _ObservedQuantiles(3, 10, NumberOfStations)
-            For n = 1 To NumberOfStations
+            ReDim _ObservedQuantiles(3, 10, NAll)
+            For n = 1 To NAll
                 For j = 0 To 4
                     ' EmpiricalProbability is used as an exceedance probability, so 1 minus it is
                     ' the non-exceedance NP.
@@ -834,12 +832,12 @@ Module dist_GAM
                 If Me.StatusPAR(DistributionMOD.IDistribution.EstimationMethod.MOM) Then
                     Try
                         ' The tests take their data from Globals.prj.myStats.Data, not from st.
-                        StatTests.ChiSquared(IntMethodChi2, Globals.prj.myStats.Data, Me, DistributionMOD.IDistribution.EstimationMethod.MOM, D, ChiSq, ChiGr)
+                        StatTests.ChiSquared(IntMethodChi2, Globals.prj.myStats.Data, Me, DistributionMOD.IDistribution.EstimationMethod.MOM, pValue, StatTest, NumInt)
                         ' Chi-squared results fill slots 3-5 of row k. Slots 1-2 belong to
                         ' Kolmogorov-Smirnov and are written only in row 1.
-                        _GoodnessOfFit(k, 1, 3) = ChiSq
-                        _GoodnessOfFit(k, 1, 4) = D
-                        _GoodnessOfFit(k, 1, 5) = ChiGr
+                        _GoodnessOfFit(k, 1, 3) = StatTest
+                        _GoodnessOfFit(k, 1, 4) = pValue
+                        _GoodnessOfFit(k, 1, 5) = NumInt
                     Catch ex As Exception
                         ' -1 in all three slots marks a test that threw or an estimator without
                         ' valid parameters.
@@ -855,10 +853,10 @@ Module dist_GAM
                 End If
                 If Me.StatusPAR(DistributionMOD.IDistribution.EstimationMethod.MMV) Then
                     Try
-                        StatTests.ChiSquared(IntMethodChi2, Globals.prj.myStats.Data, Me, DistributionMOD.IDistribution.EstimationMethod.MMV, D, ChiSq, ChiGr)
-                        _GoodnessOfFit(k, 2, 3) = ChiSq
-                        _GoodnessOfFit(k, 2, 4) = D
-                        _GoodnessOfFit(k, 2, 5) = ChiGr
+                        StatTests.ChiSquared(IntMethodChi2, Globals.prj.myStats.Data, Me, DistributionMOD.IDistribution.EstimationMethod.MMV, pValue, StatTest, NumInt)
+                        _GoodnessOfFit(k, 2, 3) = StatTest
+                        _GoodnessOfFit(k, 2, 4) = pValue
+                        _GoodnessOfFit(k, 2, 5) = NumInt
                     Catch ex As Exception
                         _GoodnessOfFit(k, 2, 3) = -1
                         _GoodnessOfFit(k, 2, 4) = -1
@@ -872,10 +870,10 @@ Module dist_GAM
                 End If
                 If Me.StatusPAR(DistributionMOD.IDistribution.EstimationMethod.MML) Then
                     Try
-                        StatTests.ChiSquared(IntMethodChi2, Globals.prj.myStats.Data, Me, DistributionMOD.IDistribution.EstimationMethod.MML, D, ChiSq, ChiGr)
-                        _GoodnessOfFit(k, 3, 3) = ChiSq
-                        _GoodnessOfFit(k, 3, 4) = D
-                        _GoodnessOfFit(k, 3, 5) = ChiGr
+                        StatTests.ChiSquared(IntMethodChi2, Globals.prj.myStats.Data, Me, DistributionMOD.IDistribution.EstimationMethod.MML, pValue, StatTest, NumInt)
+                        _GoodnessOfFit(k, 3, 3) = StatTest
+                        _GoodnessOfFit(k, 3, 4) = pValue
+                        _GoodnessOfFit(k, 3, 5) = NumInt
                     Catch ex As Exception
                         _GoodnessOfFit(k, 3, 3) = -1
                         _GoodnessOfFit(k, 3, 4) = -1
@@ -890,11 +888,11 @@ Module dist_GAM
             '------------------------------------------------------------------------------------------
             If Me.StatusPAR(DistributionMOD.IDistribution.EstimationMethod.MOM) Then
                 Try
-                    StatTests.KolmogorovSmirnov(Globals.prj.myStats.Data, Me, DistributionMOD.IDistribution.EstimationMethod.MOM, D, ChiSq)
+                    StatTests.KolmogorovSmirnov(Globals.prj.myStats.Data, Me, DistributionMOD.IDistribution.EstimationMethod.MOM, pValue, StatTest)
                     ' Kolmogorov-Smirnov results go to row 1 only, with its two outputs in slots 1
                     ' and 2.
-                    _GoodnessOfFit(1, 1, 1) = ChiSq
-                    _GoodnessOfFit(1, 1, 2) = D
+                    _GoodnessOfFit(1, 1, 1) = StatTest
+                    _GoodnessOfFit(1, 1, 2) = pValue
                 Catch ex As Exception
                     _GoodnessOfFit(1, 1, 1) = -1
                     _GoodnessOfFit(1, 1, 2) = -1
@@ -906,9 +904,9 @@ Module dist_GAM
 
             If Me.StatusPAR(DistributionMOD.IDistribution.EstimationMethod.MMV) Then
                 Try
-                    StatTests.KolmogorovSmirnov(Globals.prj.myStats.Data, Me, DistributionMOD.IDistribution.EstimationMethod.MMV, D, ChiSq)
-                    _GoodnessOfFit(1, 2, 1) = ChiSq
-                    _GoodnessOfFit(1, 2, 2) = D
+                    StatTests.KolmogorovSmirnov(Globals.prj.myStats.Data, Me, DistributionMOD.IDistribution.EstimationMethod.MMV, pValue, StatTest)
+                    _GoodnessOfFit(1, 2, 1) = StatTest
+                    _GoodnessOfFit(1, 2, 2) = pValue
                 Catch ex As Exception
                     _GoodnessOfFit(1, 2, 1) = -1
                     _GoodnessOfFit(1, 2, 2) = -1
@@ -920,9 +918,9 @@ Module dist_GAM
 
             If Me.StatusPAR(DistributionMOD.IDistribution.EstimationMethod.MML) Then
                 Try
-                    StatTests.KolmogorovSmirnov(Globals.prj.myStats.Data, Me, DistributionMOD.IDistribution.EstimationMethod.MML, D, ChiSq)
-                    _GoodnessOfFit(1, 3, 1) = ChiSq
-                    _GoodnessOfFit(1, 3, 2) = D
+                    StatTests.KolmogorovSmirnov(Globals.prj.myStats.Data, Me, DistributionMOD.IDistribution.EstimationMethod.MML, pValue, StatTest)
+                    _GoodnessOfFit(1, 3, 1) = StatTest
+                    _GoodnessOfFit(1, 3, 2) = pValue
                 Catch ex As Exception
                     _GoodnessOfFit(1, 3, 1) = -1
                     _GoodnessOfFit(1, 3, 2) = -1

@@ -492,7 +492,7 @@ Module dist_GUM
 
         Public Sub PerformCalc(ByVal st As ALEA.DistributionMOD.BasicStats) Implements DistributionMOD.IDistribution.PerformCalc
 
-            Dim CutOff As Integer = (Globals.NotableRP.GetUpperBound(0))
+            Dim nRP As Integer = (Globals.NotableRP.GetUpperBound(0))
             Dim n As Integer = st.n
 
 
@@ -500,11 +500,11 @@ Module dist_GUM
 
             'calcula quantis notaveis
 
-            ReDim _NotableQuantiles(3, 2, CutOff)
+            ReDim _NotableQuantiles(3, 2, nRP)
             Dim i As Integer
             Dim j As Integer
-            Dim Prob, p As Double
-            For i = 1 To CutOff
+            Dim Prob, StatTest As Double
+            For i = 1 To nRP
                 ' A return period T maps to non-exceedance probability 1 − 1/T. For example, T =
                 ' 100 gives 0.99. NotableRP(0) is skipped.
                 Prob = 1 - 1 / Globals.NotableRP(i)
@@ -549,22 +549,22 @@ Module dist_GUM
             Next
 
             'calcula ajustamento
-            Dim GoF As Double
-            Dim DegFree As Integer
+            Dim pValue As Double
+            Dim NumInt As Integer
             Dim NumIntMethod As Histograma.Histograma.NumIntMeth
             For i = 1 To 5
                 'define o metodo de calculo do numero de intervalos
                 Select Case i
                     Case 1
-                        NumIntMethod = CType(2, Histograma.Histograma.NumIntMeth)
+                        NumIntMethod = Histograma.Histograma.NumIntMeth.Sturges
                     Case 2
-                        NumIntMethod = CType(0, Histograma.Histograma.NumIntMeth)
+                        NumIntMethod = Histograma.Histograma.NumIntMeth.Scott
                     Case 3
-                        NumIntMethod = CType(1, Histograma.Histograma.NumIntMeth)
+                        NumIntMethod = Histograma.Histograma.NumIntMeth.Freedman
                     Case 4
-                        NumIntMethod = CType(4, Histograma.Histograma.NumIntMeth)
+                        NumIntMethod = Histograma.Histograma.NumIntMeth.Knuth
                     Case 5
-                        NumIntMethod = CType(3, Histograma.Histograma.NumIntMeth)
+                        NumIntMethod = Histograma.Histograma.NumIntMeth.Shimazaki_Shinomoto
                 End Select
                 'valida metodo para testes de aderencia
                 If StatusPAR(DistributionMOD.IDistribution.EstimationMethod.MOM) Then
@@ -572,13 +572,13 @@ Module dist_GUM
                         ' The tests read the sample from Globals.prj.myStats.Data, not from st, so
                         ' both must describe the same sample.
                         StatTests.ChiSquared(NumIntMethod, Globals.prj.myStats.Data, _
-                                             Me, DistributionMOD.IDistribution.EstimationMethod.MOM, GoF, p, DegFree)
+                                             Me, DistributionMOD.IDistribution.EstimationMethod.MOM, pValue, StatTest, NumInt)
                         ' Layout of _GoodnessOfFit(rule, method, slot): slots 3, 4 and 5 hold the
-                        ' chi-squared p-value, statistic and degrees of freedom. The method index
+                        ' chi-squared statistic, p-value and number of classes. The method index
                         ' is 1 for MOM, 2 for MMV and 3 for MML.
-                        _GoodnessOfFit(i, 1, 3) = p
-                        _GoodnessOfFit(i, 1, 4) = GoF
-                        _GoodnessOfFit(i, 1, 5) = DegFree
+                        _GoodnessOfFit(i, 1, 3) = StatTest
+                        _GoodnessOfFit(i, 1, 4) = pValue
+                        _GoodnessOfFit(i, 1, 5) = NumInt
                     Catch ex As Exception
                         _GoodnessOfFit(i, 1, 3) = -1
                         _GoodnessOfFit(i, 1, 4) = -1
@@ -593,10 +593,10 @@ Module dist_GUM
                 If StatusPAR(DistributionMOD.IDistribution.EstimationMethod.MMV) Then
                     Try
                         StatTests.ChiSquared(NumIntMethod, Globals.prj.myStats.Data, _
-                                             Me, DistributionMOD.IDistribution.EstimationMethod.MMV, GoF, p, DegFree)
-                        _GoodnessOfFit(i, 2, 3) = p
-                        _GoodnessOfFit(i, 2, 4) = GoF
-                        _GoodnessOfFit(i, 2, 5) = DegFree
+                                             Me, DistributionMOD.IDistribution.EstimationMethod.MMV, pValue, StatTest, NumInt)
+                        _GoodnessOfFit(i, 2, 3) = StatTest
+                        _GoodnessOfFit(i, 2, 4) = pValue
+                        _GoodnessOfFit(i, 2, 5) = NumInt
                     Catch ex As Exception
                         _GoodnessOfFit(i, 2, 3) = -1
                         _GoodnessOfFit(i, 2, 4) = -1
@@ -611,10 +611,10 @@ Module dist_GUM
                 If StatusPAR(DistributionMOD.IDistribution.EstimationMethod.MML) Then
                     Try
                         StatTests.ChiSquared(NumIntMethod, Globals.prj.myStats.Data, _
-                                             Me, DistributionMOD.IDistribution.EstimationMethod.MML, GoF, p, DegFree)
-                        _GoodnessOfFit(i, 3, 3) = p
-                        _GoodnessOfFit(i, 3, 4) = GoF
-                        _GoodnessOfFit(i, 3, 5) = DegFree
+                                             Me, DistributionMOD.IDistribution.EstimationMethod.MML, pValue, StatTest, NumInt)
+                        _GoodnessOfFit(i, 3, 3) = StatTest
+                        _GoodnessOfFit(i, 3, 4) = pValue
+                        _GoodnessOfFit(i, 3, 5) = NumInt
                     Catch ex As Exception
                         _GoodnessOfFit(i, 3, 3) = -1
                         _GoodnessOfFit(i, 3, 4) = -1
@@ -632,11 +632,11 @@ Module dist_GUM
             If StatusPAR(DistributionMOD.IDistribution.EstimationMethod.MOM) Then
                 Try
                     StatTests.KolmogorovSmirnov(Globals.prj.myStats.Data, _
-                                                Me, DistributionMOD.IDistribution.EstimationMethod.MOM, GoF, p)
-                    ' Only row 1 carries Kolmogorov-Smirnov results, in slots 1 (p-value) and 2
-                    ' (statistic).
-                    _GoodnessOfFit(1, 1, 1) = p
-                    _GoodnessOfFit(1, 1, 2) = GoF
+                                                Me, DistributionMOD.IDistribution.EstimationMethod.MOM, pValue, StatTest)
+                    ' Only row 1 carries Kolmogorov-Smirnov results, in slots 1 (statistic) and 2
+                    ' (p-value).
+                    _GoodnessOfFit(1, 1, 1) = StatTest
+                    _GoodnessOfFit(1, 1, 2) = pValue
                 Catch ex As Exception
                     _GoodnessOfFit(1, 1, 1) = -1
                     _GoodnessOfFit(1, 1, 2) = -1
@@ -649,9 +649,9 @@ Module dist_GUM
             If StatusPAR(DistributionMOD.IDistribution.EstimationMethod.MMV) Then
                 Try
                     StatTests.KolmogorovSmirnov(Globals.prj.myStats.Data, _
-                                                Me, DistributionMOD.IDistribution.EstimationMethod.MMV, GoF, p)
-                    _GoodnessOfFit(1, 2, 1) = p
-                    _GoodnessOfFit(1, 2, 2) = GoF
+                                                Me, DistributionMOD.IDistribution.EstimationMethod.MMV, pValue, StatTest)
+                    _GoodnessOfFit(1, 2, 1) = StatTest
+                    _GoodnessOfFit(1, 2, 2) = pValue
                 Catch ex As Exception
                     _GoodnessOfFit(1, 2, 1) = -1
                     _GoodnessOfFit(1, 2, 2) = -1
@@ -664,9 +664,9 @@ Module dist_GUM
             If StatusPAR(DistributionMOD.IDistribution.EstimationMethod.MML) Then
                 Try
                     StatTests.KolmogorovSmirnov(Globals.prj.myStats.Data, _
-                                                Me, DistributionMOD.IDistribution.EstimationMethod.MML, GoF, p)
-                    _GoodnessOfFit(1, 3, 1) = p
-                    _GoodnessOfFit(1, 3, 2) = GoF
+                                                Me, DistributionMOD.IDistribution.EstimationMethod.MML, pValue, StatTest)
+                    _GoodnessOfFit(1, 3, 1) = StatTest
+                    _GoodnessOfFit(1, 3, 2) = pValue
                 Catch ex As Exception
                     _GoodnessOfFit(1, 3, 1) = -1
                     _GoodnessOfFit(1, 3, 2) = -1

@@ -498,7 +498,7 @@ Module dist_LN2
         Public Function PDF(ByVal x As Double, ByVal Parameters() As Double, Optional ByVal Method As EstimationMethod = EstimationMethod.MOM) As Double Implements IDistribution.PDF
 
             Dim LogN2 As LogNormalDist
-            Dim Res As Boolean = True
+            Dim IsValid As Boolean = True
 
             If VerifyParameters(Parameters) = False Then
                 PDF = -1
@@ -508,7 +508,7 @@ Module dist_LN2
 
             Try
 
-                If Method <> EstimationMethod.MOM Then StatusPDF(Method) = Res And StatusPDF(Method)
+                If Method <> EstimationMethod.MOM Then StatusPDF(Method) = IsValid And StatusPDF(Method)
                 LogN2 = New GammaBeta.LogNormalDist(Parameters(1), Parameters(2))
                 Return LogN2.p(x)
 
@@ -544,7 +544,6 @@ Module dist_LN2
         Public Function QUA(ByVal prob As Double, ByVal Parameters() As Double, Optional ByVal Method As EstimationMethod = EstimationMethod.MOM) As Double Implements IDistribution.QUA
 
             Dim LogN2 As LogNormalDist
-            Dim Res As Boolean
 
             If VerifyParameters(Parameters) = False Then
                 ' A log-normal quantile is always positive, so -1 cannot be mistaken for a result.
@@ -588,7 +587,7 @@ Module dist_LN2
                                                   ByVal Stats As BasicStats, Optional ByVal Method As EstimationMethod = EstimationMethod.MOM) As Double Implements IDistribution.FrequencyFactor
 
             Dim zp As Double
-            Dim st As Boolean = True
+            Dim IsValid As Boolean = True
 
             ' T must exceed 1 so that 1 − 1/T lies in (0, 1). T = 1 would ask for the quantile at
             ' probability 0, T below 1 for a negative probability, and T = 0 would divide by zero.
@@ -612,7 +611,7 @@ Module dist_LN2
 
                 Dim sigma As Double = Parameters(2)
 
-                If Method <> EstimationMethod.MOM Then StatusFRF(Method) = st And StatusFRF(Method)
+                If Method <> EstimationMethod.MOM Then StatusFRF(Method) = IsValid And StatusFRF(Method)
                 ' Frequency factor K such that x_T = mean·(1 + K·CV), with mean = exp(mu +
                 ' sigma²/2) and CV = sqrt(exp(sigma²) − 1). mu cancels out, so only Parameters(2)
                 ' is used. Example: sigma = 0.5 and T = 100 give zp ≈ 2.326, a numerator ≈ 1.824,
@@ -654,7 +653,7 @@ Module dist_LN2
             Dim sigma2 As Double
             Dim ster As Double
             Dim zp As Double
-            Dim st As Boolean = True
+            Dim IsValid As Boolean = True
 
             ' Unlike CDF, PDF, QUA and FrequencyFactor, failures here clear the status flag for
             ' every method, MOM included.
@@ -680,9 +679,9 @@ Module dist_LN2
                 sigma = Par(Method)(2)
                 iT = FrequencyFactor(T, Method, Stats)
                 sigma2 = Math.Sqrt(Math.Exp(sigma * sigma) - 1)
-                ' st is always True, so this can only keep the current flag. Once cleared,
+                ' IsValid is always True, so this can only keep the current flag. Once cleared,
                 ' StatusSER stays False.
-                StatusSER(Method) = st And StatusSER(Method)
+                StatusSER(Method) = IsValid And StatusSER(Method)
 
                 Select Case Method
                     Case EstimationMethod.MOM
@@ -722,7 +721,7 @@ Module dist_LN2
 
             Dim nyr As Integer
             Dim nd As Integer
-            Dim RP As Double
+            Dim prob As Double
 
             ' NotableRP is used from index 1 up to its upper bound. Position 0 of the results
             ' stays 0.
@@ -743,25 +742,25 @@ Module dist_LN2
                 ' Converts the return period to a non-exceedance probability for QUA, while
                 ' StandardError takes the return period itself. Example: NotableRP(i) = 50 gives
                 ' 0.98.
-                RP = 1 - 1 / NotableRP(i)
+                prob = 1 - 1 / NotableRP(i)
 
                 ' The ReDim above cleared the array, so a method whose parameters failed leaves 0
                 ' in its slots rather than -1.
                 If StatusPAR(EstimationMethod.MOM) = True Then
 
-                    _NotableQuantiles(1, 1, i) = QUA(RP, EstimationMethod.MOM)
+                    _NotableQuantiles(1, 1, i) = QUA(prob, EstimationMethod.MOM)
                     _NotableQuantiles(1, 2, i) = StandardError(NotableRP(i), EstimationMethod.MOM, st)
 
                 End If
                 If StatusPAR(EstimationMethod.MMV) = True Then
 
-                    _NotableQuantiles(2, 1, i) = QUA(RP, EstimationMethod.MMV)
+                    _NotableQuantiles(2, 1, i) = QUA(prob, EstimationMethod.MMV)
                     _NotableQuantiles(2, 2, i) = StandardError(NotableRP(i), EstimationMethod.MMV, st)
 
                 End If
                 If StatusPAR(EstimationMethod.MML) = True Then
 
-                    _NotableQuantiles(3, 1, i) = QUA(RP, EstimationMethod.MML)
+                    _NotableQuantiles(3, 1, i) = QUA(prob, EstimationMethod.MML)
                     _NotableQuantiles(3, 2, i) = StandardError(NotableRP(i), EstimationMethod.MML, st)
 
                 End If
@@ -776,28 +775,28 @@ Module dist_LN2
                 ' and its standard error in slot j + 6.
                 For j As Integer = 0 To 4
 
-                    ' EmpiricalProbability is used as an exceedance probability: RP is its
-                    ' complement, and 1/(1 − RP) turns it back into a return period for
+                    ' EmpiricalProbability is used as an exceedance probability: prob is its
+                    ' complement, and 1/(1 − prob) turns it back into a return period for
                     ' StandardError. If it returns 1, T is 1 and the stored error is -1.
-                    RP = 1 - EmpiricalProbability(j, i, nd)
+                    prob = 1 - EmpiricalProbability(j, i, nd)
 
 
                     If StatusPAR(EstimationMethod.MOM) = True Then
 
-                        _ObservedQuantiles(1, j + 1, i) = QUA(RP, EstimationMethod.MOM)
-                        _ObservedQuantiles(1, j + 6, i) = StandardError(1 / (1 - RP), EstimationMethod.MOM, st)
+                        _ObservedQuantiles(1, j + 1, i) = QUA(prob, EstimationMethod.MOM)
+                        _ObservedQuantiles(1, j + 6, i) = StandardError(1 / (1 - prob), EstimationMethod.MOM, st)
 
                     End If
                     If StatusPAR(EstimationMethod.MMV) = True Then
 
-                        _ObservedQuantiles(2, j + 1, i) = QUA(RP, EstimationMethod.MMV)
-                        _ObservedQuantiles(2, j + 6, i) = StandardError(1 / (1 - RP), EstimationMethod.MMV, st)
+                        _ObservedQuantiles(2, j + 1, i) = QUA(prob, EstimationMethod.MMV)
+                        _ObservedQuantiles(2, j + 6, i) = StandardError(1 / (1 - prob), EstimationMethod.MMV, st)
 
                     End If
                     If StatusPAR(EstimationMethod.MML) = True Then
 
-                        _ObservedQuantiles(3, j + 1, i) = QUA(RP, EstimationMethod.MML)
-                        _ObservedQuantiles(3, j + 6, i) = StandardError(1 / (1 - RP), EstimationMethod.MML, st)
+                        _ObservedQuantiles(3, j + 1, i) = QUA(prob, EstimationMethod.MML)
+                        _ObservedQuantiles(3, j + 6, i) = StandardError(1 / (1 - prob), EstimationMethod.MML, st)
 
                     End If
 
@@ -805,7 +804,7 @@ Module dist_LN2
             Next
 
             'Goodness of Fit
-            Dim intm1 As NumIntMeth
+            Dim NumIntMethod As NumIntMeth
             Dim pnbins As Integer
             Dim chis As Double
             Dim pvalCS As Double
@@ -813,22 +812,22 @@ Module dist_LN2
             For i As Integer = 1 To 5
 
                 If i = 1 Then
-                    intm1 = NumIntMeth.Sturges
+                    NumIntMethod = NumIntMeth.Sturges
                 ElseIf i = 2 Then
-                    intm1 = NumIntMeth.Scott
+                    NumIntMethod = NumIntMeth.Scott
                 ElseIf i = 3 Then
-                    intm1 = NumIntMeth.Freedman
+                    NumIntMethod = NumIntMeth.Freedman
                 ElseIf i = 4 Then
-                    intm1 = NumIntMeth.Knuth
+                    NumIntMethod = NumIntMeth.Knuth
                 ElseIf i = 5 Then
-                    intm1 = NumIntMeth.Shimazaki_Shinomoto
+                    NumIntMethod = NumIntMeth.Shimazaki_Shinomoto
                 End If
 
                 ' A method whose parameters failed verification is not tested and gets -1 in all
                 ' three slots.
                 If StatusPAR(EstimationMethod.MOM) = True Then
                     Try
-                        ChiSquared(intm1, prj.myStats.Data, Me, EstimationMethod.MOM, pvalCS, chis, pnbins)
+                        ChiSquared(NumIntMethod, prj.myStats.Data, Me, EstimationMethod.MOM, pvalCS, chis, pnbins)
                         _GoodnessOfFit(i, 1, 3) = chis
                         _GoodnessOfFit(i, 1, 4) = pvalCS
                         _GoodnessOfFit(i, 1, 5) = pnbins
@@ -846,7 +845,7 @@ Module dist_LN2
 
                 If StatusPAR(EstimationMethod.MMV) = True Then
                     Try
-                        ChiSquared(intm1, prj.myStats.Data, Me, EstimationMethod.MMV, pvalCS, chis, pnbins)
+                        ChiSquared(NumIntMethod, prj.myStats.Data, Me, EstimationMethod.MMV, pvalCS, chis, pnbins)
                         _GoodnessOfFit(i, 2, 3) = chis
                         _GoodnessOfFit(i, 2, 4) = pvalCS
                         _GoodnessOfFit(i, 2, 5) = pnbins
@@ -864,7 +863,7 @@ Module dist_LN2
 
                 If StatusPAR(EstimationMethod.MML) = True Then
                     Try
-                        ChiSquared(intm1, prj.myStats.Data, Me, EstimationMethod.MML, pvalCS, chis, pnbins)
+                        ChiSquared(NumIntMethod, prj.myStats.Data, Me, EstimationMethod.MML, pvalCS, chis, pnbins)
                         _GoodnessOfFit(i, 3, 3) = chis
                         _GoodnessOfFit(i, 3, 4) = pvalCS
                         _GoodnessOfFit(i, 3, 5) = pnbins

@@ -369,7 +369,7 @@ Module dist_LN3
         ''' <summary>
         ''' Calcula todos os parâmetros (PWM, MML e MV) de uma dada distribuição
         ''' </summary>
-        Private Sub Calculate_parameters(ByVal Stats As DistributionMOD.BasicStats) Implements DistributionMOD.IDistribution.CalculateParameters
+        Private Sub CalculateParameters(ByVal Stats As DistributionMOD.BasicStats) Implements DistributionMOD.IDistribution.CalculateParameters
 
             'parametros (calculo do metodo dos momentos)
             Me.CalculateParametersMOM(Stats)
@@ -739,7 +739,7 @@ Module dist_LN3
             Dim n As Integer = st.n
 
             'Obtem os parâmetros da distribuição
-            Me.Calculate_parameters(st)
+            Me.CalculateParameters(st)
 
             'Obtem os quantis
             Dim ik, id, i As Integer, P As Double
@@ -790,35 +790,36 @@ Module dist_LN3
             Next
 
             'Goodness of fit
-            Dim lim2, lim1 As Double
-            Dim ngrau As Integer
+            Dim StatTest, pValue As Double
+            Dim NumInt As Integer
             Dim metodo As Histograma.Histograma.NumIntMeth
             ' Rows i = 1 to 5 of _GoodnessOfFit take one histogram binning rule each. Slots 3, 4
-            ' and 5 hold lim2, lim1 and the degrees of freedom. -1 marks a test that failed or was
-            ' skipped.
+            ' and 5 hold the statistic, the p-value and the number of classes. -1 marks a test that
+            ' failed or was skipped.
             For i = 1 To 5
                 'figure 
                 Select Case i
                     Case 1
-                        metodo = 2 'Sturges
+                        metodo = Histograma.Histograma.NumIntMeth.Sturges
                     Case 2
-                        metodo = 0 'Scott
+                        metodo = Histograma.Histograma.NumIntMeth.Scott
                     Case 3
-                        metodo = 1 'Freedman
+                        metodo = Histograma.Histograma.NumIntMeth.Freedman
                     Case 4
-                        metodo = 4 'Knuth
+                        metodo = Histograma.Histograma.NumIntMeth.Knuth
                     Case 5
-                        metodo = 3 'Shimazaki-Shinomoto
+                        metodo = Histograma.Histograma.NumIntMeth.Shimazaki_Shinomoto
                 End Select
 
                 If StatusPAR(DistributionMOD.IDistribution.EstimationMethod.MOM) Then
                     Try
                         ' The tests read Globals.prj.myStats.Data, not st, so results follow the
-                        ' project's data set. lim1, lim2 and ngrau are read back after the call.
-                        StatTests.ChiSquared(metodo, Globals.prj.myStats.Data, Me, DistributionMOD.IDistribution.EstimationMethod.MOM, lim1, lim2, ngrau)
-                        _GoodnessOfFit(i, 1, 3) = lim2
-                        _GoodnessOfFit(i, 1, 4) = lim1
-                        _GoodnessOfFit(i, 1, 5) = ngrau
+                        ' project's data set. pValue, StatTest and NumInt are read back after the
+                        ' call.
+                        StatTests.ChiSquared(metodo, Globals.prj.myStats.Data, Me, DistributionMOD.IDistribution.EstimationMethod.MOM, pValue, StatTest, NumInt)
+                        _GoodnessOfFit(i, 1, 3) = StatTest
+                        _GoodnessOfFit(i, 1, 4) = pValue
+                        _GoodnessOfFit(i, 1, 5) = NumInt
                     Catch ex As Exception
                         _GoodnessOfFit(i, 1, 3) = -1
                         _GoodnessOfFit(i, 1, 4) = -1
@@ -831,10 +832,10 @@ Module dist_LN3
                 End If
                 If StatusPAR(DistributionMOD.IDistribution.EstimationMethod.MMV) Then
                     Try
-                        StatTests.ChiSquared(metodo, Globals.prj.myStats.Data, Me, DistributionMOD.IDistribution.EstimationMethod.MMV, lim1, lim2, ngrau)
-                        _GoodnessOfFit(i, 2, 3) = lim2
-                        _GoodnessOfFit(i, 2, 4) = lim1
-                        _GoodnessOfFit(i, 2, 5) = ngrau
+                        StatTests.ChiSquared(metodo, Globals.prj.myStats.Data, Me, DistributionMOD.IDistribution.EstimationMethod.MMV, pValue, StatTest, NumInt)
+                        _GoodnessOfFit(i, 2, 3) = StatTest
+                        _GoodnessOfFit(i, 2, 4) = pValue
+                        _GoodnessOfFit(i, 2, 5) = NumInt
                     Catch ex As Exception
                         _GoodnessOfFit(i, 2, 3) = -1
                         _GoodnessOfFit(i, 2, 4) = -1
@@ -847,10 +848,10 @@ Module dist_LN3
                 End If
                 If StatusPAR(DistributionMOD.IDistribution.EstimationMethod.MML) Then
                     Try
-                        StatTests.ChiSquared(metodo, Globals.prj.myStats.Data, Me, DistributionMOD.IDistribution.EstimationMethod.MML, lim1, lim2, ngrau)
-                        _GoodnessOfFit(i, 3, 3) = lim2
-                        _GoodnessOfFit(i, 3, 4) = lim1
-                        _GoodnessOfFit(i, 3, 5) = ngrau
+                        StatTests.ChiSquared(metodo, Globals.prj.myStats.Data, Me, DistributionMOD.IDistribution.EstimationMethod.MML, pValue, StatTest, NumInt)
+                        _GoodnessOfFit(i, 3, 3) = StatTest
+                        _GoodnessOfFit(i, 3, 4) = pValue
+                        _GoodnessOfFit(i, 3, 5) = NumInt
                     Catch ex As Exception
                         _GoodnessOfFit(i, 3, 3) = -1
                         _GoodnessOfFit(i, 3, 4) = -1
@@ -865,10 +866,10 @@ Module dist_LN3
             'K-S
             If StatusPAR(DistributionMOD.IDistribution.EstimationMethod.MOM) Then
                 Try
-                    ' K-S results go only in row 1, slots 1 (lim2) and 2 (lim1).
-                    StatTests.KolmogorovSmirnov(Globals.prj.myStats.Data, Me, DistributionMOD.IDistribution.EstimationMethod.MOM, lim1, lim2)
-                    _GoodnessOfFit(1, 1, 1) = lim2
-                    _GoodnessOfFit(1, 1, 2) = lim1
+                    ' K-S results go only in row 1, slots 1 (statistic) and 2 (p-value).
+                    StatTests.KolmogorovSmirnov(Globals.prj.myStats.Data, Me, DistributionMOD.IDistribution.EstimationMethod.MOM, pValue, StatTest)
+                    _GoodnessOfFit(1, 1, 1) = StatTest
+                    _GoodnessOfFit(1, 1, 2) = pValue
                 Catch ex As Exception
                     _GoodnessOfFit(1, 1, 1) = -1
                     _GoodnessOfFit(1, 1, 2) = -1
@@ -880,9 +881,9 @@ Module dist_LN3
 
             If StatusPAR(DistributionMOD.IDistribution.EstimationMethod.MMV) Then
                 Try
-                    StatTests.KolmogorovSmirnov(Globals.prj.myStats.Data, Me, DistributionMOD.IDistribution.EstimationMethod.MMV, lim1, lim2)
-                    _GoodnessOfFit(1, 2, 1) = lim2
-                    _GoodnessOfFit(1, 2, 2) = lim1
+                    StatTests.KolmogorovSmirnov(Globals.prj.myStats.Data, Me, DistributionMOD.IDistribution.EstimationMethod.MMV, pValue, StatTest)
+                    _GoodnessOfFit(1, 2, 1) = StatTest
+                    _GoodnessOfFit(1, 2, 2) = pValue
                 Catch ex As Exception
                     _GoodnessOfFit(1, 2, 1) = -1
                     _GoodnessOfFit(1, 2, 2) = -1
@@ -893,9 +894,9 @@ Module dist_LN3
             End If
             If StatusPAR(DistributionMOD.IDistribution.EstimationMethod.MML) Then
                 Try
-                    StatTests.KolmogorovSmirnov(Globals.prj.myStats.Data, Me, DistributionMOD.IDistribution.EstimationMethod.MML, lim1, lim2)
-                    _GoodnessOfFit(1, 3, 1) = lim2
-                    _GoodnessOfFit(1, 3, 2) = lim1
+                    StatTests.KolmogorovSmirnov(Globals.prj.myStats.Data, Me, DistributionMOD.IDistribution.EstimationMethod.MML, pValue, StatTest)
+                    _GoodnessOfFit(1, 3, 1) = StatTest
+                    _GoodnessOfFit(1, 3, 2) = pValue
                 Catch ex As Exception
                     _GoodnessOfFit(1, 3, 1) = -1
                     _GoodnessOfFit(1, 3, 2) = -1
@@ -1010,7 +1011,7 @@ Module dist_LN3
 
         ''' <summary>
         ''' Maximum-likelihood fit. The search starts from the MOM lower bound Par(3), so
-        ''' CalculateParametersMOM must run before this; Calculate_parameters keeps that order.
+        ''' CalculateParametersMOM must run before this; CalculateParameters keeps that order.
         ''' </summary>
         Private Sub CalculateParametersMMV(ByVal Stats As DistributionMOD.BasicStats)
 
@@ -1047,7 +1048,7 @@ Module dist_LN3
 
             Catch wt As Exception
                 ' A failed search fills all three parameters with -1. Par(2) = -1 then fails
-                ' VerifyParameters, so the later re-check in Calculate_parameters still gives
+                ' VerifyParameters, so the later re-check in CalculateParameters still gives
                 ' False.
                 Par(IDistribution.EstimationMethod.MMV)(1) = -1
                 Par(IDistribution.EstimationMethod.MMV)(2) = -1

@@ -305,11 +305,11 @@ Module dist_LP3
             CDF = CDF(x, Me.Par(Method), Method)
         End Function
         Public Function CDF(ByVal x As Double, ByVal Parameters() As Double, Optional ByVal Method As DistributionMOD.IDistribution.EstimationMethod = DistributionMOD.IDistribution.EstimationMethod.MOM) As Double Implements DistributionMOD.IDistribution.CDF
-            Dim b0 As Boolean = True
+            Dim IsValid As Boolean = True
             If Not VerifyParameters(Parameters) Then
                 ' −1 marks failure, a value no probability takes. Status flags are touched only
-                ' for a nonzero Method value.
-                CDF = -1 : If Method <> 0 Then Me.StatusCDF(Method) = False
+                ' for a Method other than MOM.
+                CDF = -1 : If Method <> EstimationMethod.MOM Then Me.StatusCDF(Method) = False
                 Exit Function
             End If
 
@@ -326,10 +326,10 @@ Module dist_LP3
 
                 ' This And can only keep or clear the flag, so one failure stays recorded until
                 ' the flag is set True through the property.
-                If Method <> 0 Then Me.StatusCDF(Method) = b0 And Me.StatusCDF(Method)
+                If Method <> EstimationMethod.MOM Then Me.StatusCDF(Method) = IsValid And Me.StatusCDF(Method)
                 CDF = Chi2.cdf(U)
             Catch ex As Exception
-                CDF = -1 : If Method <> 0 Then Me.StatusCDF(Method) = False
+                CDF = -1 : If Method <> EstimationMethod.MOM Then Me.StatusCDF(Method) = False
                 Exit Function
             End Try
         End Function
@@ -337,9 +337,9 @@ Module dist_LP3
             PDF = PDF(x, Me.Par(Method), Method)
         End Function
         Public Function PDF(ByVal x As Double, ByVal Parameters() As Double, Optional ByVal Method As DistributionMOD.IDistribution.EstimationMethod = DistributionMOD.IDistribution.EstimationMethod.MOM) As Double Implements DistributionMOD.IDistribution.PDF
-            Dim b0 As Boolean = True
+            Dim IsValid As Boolean = True
             If Not VerifyParameters(Parameters) Then
-                PDF = -1 : If Method <> 0 Then Me.StatusPDF(Method) = False
+                PDF = -1 : If Method <> EstimationMethod.MOM Then Me.StatusPDF(Method) = False
                 Exit Function
             End If
 
@@ -348,13 +348,13 @@ Module dist_LP3
                 Dim BETA As Double = Parameters(2)
                 Dim GAMA As Double = Parameters(3)
                 Dim W As Double = (Math.Log(x) - GAMA) / ALFA
-                If Method <> 0 Then Me.StatusPDF(Method) = b0 And Me.StatusPDF(Method)
+                If Method <> EstimationMethod.MOM Then Me.StatusPDF(Method) = IsValid And Me.StatusPDF(Method)
                 ' The density W^(BETA−1)·e^(−W)/(x·|ALFA|·Γ(BETA)) is computed in logs; with BETA
                 ' = 1 it is e^(−W)/(x·ALFA). Math.Log(W) for W < 0 gives NaN without throwing, so
                 ' x below exp(GAMA) returns NaN, not −1.
                 PDF = Math.Exp(-(Math.Log(x) + Math.Log(Math.Abs(ALFA)) + GammaBeta.gammln(BETA) + W + (1 - BETA) * Math.Log(W)))
             Catch ex As Exception
-                PDF = -1 : If Method <> 0 Then Me.StatusPDF(Method) = False
+                PDF = -1 : If Method <> EstimationMethod.MOM Then Me.StatusPDF(Method) = False
                 Exit Function
             End Try
         End Function
@@ -362,9 +362,9 @@ Module dist_LP3
             QUA = QUA(prob, Me.Par(Method), Method)
         End Function
         Public Function QUA(ByVal prob As Double, ByVal Parameters() As Double, Optional ByVal Method As DistributionMOD.IDistribution.EstimationMethod = DistributionMOD.IDistribution.EstimationMethod.MOM) As Double Implements DistributionMOD.IDistribution.QUA
-            Dim b0 As Boolean = True
+            Dim IsValid As Boolean = True
             If Not VerifyParameters(Parameters) Then
-                QUA = -1 : If Method <> 0 Then Me.StatusQUA(Method) = False
+                QUA = -1 : If Method <> EstimationMethod.MOM Then Me.StatusQUA(Method) = False
                 Exit Function
             End If
 
@@ -387,28 +387,28 @@ Module dist_LP3
                 ' k·c⁴. 4.286694101508916E-05 = 1/23328 = (1/3)(1/6)^5 gives the c⁵/3 term.
                 ' Example: prob = 0.99 (k ≈ 2.326) and BETA = 4 (gamma = 1) give z ≈ 3.03.
                 z = k + k2 * gamma + k3 * gamma ^ 2 - k4 * gamma ^ 3 + k5 * gamma ^ 4 + (4.286694101508916E-05) * gamma ^ 5
-                If Method <> 0 Then Me.StatusQUA(Method) = b0 And Me.StatusQUA(Method)
+                If Method <> EstimationMethod.MOM Then Me.StatusQUA(Method) = IsValid And Me.StatusQUA(Method)
                 ' The quantile in x is the exponential of the log-space quantile mu + z·σ.
                 QUA = Math.Exp(mu + z * Math.Sqrt(sigma2))
             Catch ex As Exception
-                QUA = -1 : If Method <> 0 Then Me.StatusQUA(Method) = False
+                QUA = -1 : If Method <> EstimationMethod.MOM Then Me.StatusQUA(Method) = False
                 Exit Function
             End Try
         End Function
         Public Function FrequencyFactor(ByVal T As Double, ByVal Method As DistributionMOD.IDistribution.EstimationMethod, ByVal Stats As DistributionMOD.BasicStats) As Double Implements DistributionMOD.IDistribution.FrequencyFactor
             FrequencyFactor = FrequencyFactor(T, Me.Par(Method), Stats, Method)
         End Function
-        Public Function FrequencyFactor(ByVal T0 As Double, ByVal Parameters() As Double, ByVal Stats As DistributionMOD.BasicStats, Optional ByVal Method As DistributionMOD.IDistribution.EstimationMethod = DistributionMOD.IDistribution.EstimationMethod.MOM) As Double Implements DistributionMOD.IDistribution.FrequencyFactor
-            Dim b0 As Boolean = True
-            ' T0 must exceed 1 so that 1 − 1/T0 lies in (0, 1); T0 = 1 would ask invcdf for
+        Public Function FrequencyFactor(ByVal T As Double, ByVal Parameters() As Double, ByVal Stats As DistributionMOD.BasicStats, Optional ByVal Method As DistributionMOD.IDistribution.EstimationMethod = DistributionMOD.IDistribution.EstimationMethod.MOM) As Double Implements DistributionMOD.IDistribution.FrequencyFactor
+            Dim IsValid As Boolean = True
+            ' T must exceed 1 so that 1 − 1/T lies in (0, 1); T = 1 would ask invcdf for
             ' probability 0.
-            If T0 <= 1 Then
-                FrequencyFactor = -1 : If Method <> 0 Then Me.StatusFRF(Method) = False
+            If T <= 1 Then
+                FrequencyFactor = -1 : If Method <> EstimationMethod.MOM Then Me.StatusFRF(Method) = False
                 Exit Function
             End If
 
             If Not VerifyParameters(Parameters) Then
-                FrequencyFactor = -1 : If Method <> 0 Then Me.StatusFRF(Method) = False
+                FrequencyFactor = -1 : If Method <> EstimationMethod.MOM Then Me.StatusFRF(Method) = False
                 Exit Function
             End If
 
@@ -419,16 +419,16 @@ Module dist_LP3
                 sigma2 = Parameters(2) * Parameters(1) ^ 2  'var
                 gamma = 2 / Math.Sqrt(Parameters(2)) 'coeficiente de sesgo
 
-                ' Exceedance 1/T0 becomes non-exceedance; T0 = 100 gives k = invcdf(0.99) ≈ 2.326.
-                k = Znor.invcdf(1 - 1 / T0)
+                ' Exceedance 1/T becomes non-exceedance; T = 100 gives k = invcdf(0.99) ≈ 2.326.
+                k = Znor.invcdf(1 - 1 / T)
                 k2 = (k ^ 2 - 1) / 6
                 k3 = 2 * (k ^ 3 - 6 * k) / 216
                 k4 = (k ^ 2 - 1) / 216
                 k5 = k / 1296
-                If Method <> 0 Then Me.StatusFRF(Method) = b0 And Me.StatusFRF(Method)
+                If Method <> EstimationMethod.MOM Then Me.StatusFRF(Method) = IsValid And Me.StatusFRF(Method)
                 FrequencyFactor = k + k2 * gamma + k3 * gamma ^ 2 - k4 * gamma ^ 3 + k5 * gamma ^ 4 + (4.286694101508916E-05) * gamma ^ 5
             Catch ex As Exception
-                FrequencyFactor = -1 : If Method <> 0 Then Me.StatusFRF(Method) = False
+                FrequencyFactor = -1 : If Method <> EstimationMethod.MOM Then Me.StatusFRF(Method) = False
                 Exit Function
             End Try
 
@@ -436,13 +436,13 @@ Module dist_LP3
         Public Function StandardError(ByVal T As Double, ByVal Method As DistributionMOD.IDistribution.EstimationMethod, ByVal Stats As DistributionMOD.BasicStats) As Double Implements DistributionMOD.IDistribution.StandardError
             StandardError = StandardError(T, Method, Me.Par(Method), Stats)
         End Function
-        Public Function StandardError(ByVal T0 As Double, ByVal Method As DistributionMOD.IDistribution.EstimationMethod, ByVal Parameters() As Double, ByVal Stats As DistributionMOD.BasicStats) As Double Implements DistributionMOD.IDistribution.StandardError
-            Dim b0 As Boolean = True
+        Public Function StandardError(ByVal T As Double, ByVal Method As DistributionMOD.IDistribution.EstimationMethod, ByVal Parameters() As Double, ByVal Stats As DistributionMOD.BasicStats) As Double Implements DistributionMOD.IDistribution.StandardError
+            Dim IsValid As Boolean = True
             If Not VerifyParameters(Parameters) Then
                 StandardError = -1 : Me.StatusSER(Method) = False
                 Exit Function
             End If
-            If T0 <= 1 Then
+            If T <= 1 Then
                 StandardError = -1 : Me.StatusSER(Method) = False
                 Exit Function
             End If
@@ -460,7 +460,7 @@ Module dist_LP3
                 sigma2 = BETA * ALFA ^ 2  'var
                 gamma = 2 / Math.Sqrt(BETA) 'coeficiente de sesgo
                 Dim k, k2, k3, k4, k5 As Double
-                k = Znor.invcdf(1 - 1 / T0)
+                k = Znor.invcdf(1 - 1 / T)
                 Select Case Method
                     Case DistributionMOD.IDistribution.EstimationMethod.MOM
                         k2 = (k ^ 2 - 1) / 6
@@ -535,7 +535,7 @@ Module dist_LP3
                         xt = (dlower + dupper) / 2
                 End Select
 
-                Me.StatusSER(Method) = b0 And Me.StatusSER(Method)
+                Me.StatusSER(Method) = IsValid And Me.StatusSER(Method)
                 Return xt
             Catch ex As Exception
                 StandardError = -1 : Me.StatusSER(Method) = False
@@ -545,10 +545,10 @@ Module dist_LP3
         Public Sub PerformCalc(ByVal st As DistributionMOD.BasicStats) Implements DistributionMOD.IDistribution.PerformCalc
 
             Dim jmaxRP As Integer = Globals.NotableRP.GetUpperBound(0)
-            Dim j3, j4 As Integer
-            Dim RP, chi1, chi2 As Double
-            Dim df As Integer
-            Dim chiM As Histograma.Histograma.NumIntMeth
+            Dim i, j As Integer
+            Dim prob, pValue, StatTest As Double
+            Dim NumInt As Integer
+            Dim NumIntMethod As Histograma.Histograma.NumIntMeth
             Dim iChi As Integer
             Dim n As Integer = st.n
             Dim Plotpos As Globals.PlotPosition
@@ -559,47 +559,47 @@ Module dist_LP3
             'calcula los cuantiles y los errores estandar de VTs
             ReDim _NotableQuantiles(3, 2, jmaxRP)
 
-            For j3 = 1 To jmaxRP
+            For i = 1 To jmaxRP
                 ' Return period T becomes non-exceedance 1 − 1/T, so T = 100 gives 0.99. Index 0
                 ' of NotableRP is skipped.
-                RP = 1 - 1.0# / Globals.NotableRP(j3)
+                prob = 1 - 1.0# / Globals.NotableRP(i)
 
                 If Me.StatusPAR(DistributionMOD.IDistribution.EstimationMethod.MOM) Then
-                    _NotableQuantiles(1, 1, j3) = Me.QUA(RP, DistributionMOD.IDistribution.EstimationMethod.MOM)
-                    _NotableQuantiles(1, 2, j3) = Me.StandardError(Globals.NotableRP(j3), DistributionMOD.IDistribution.EstimationMethod.MOM, st)
+                    _NotableQuantiles(1, 1, i) = Me.QUA(prob, DistributionMOD.IDistribution.EstimationMethod.MOM)
+                    _NotableQuantiles(1, 2, i) = Me.StandardError(Globals.NotableRP(i), DistributionMOD.IDistribution.EstimationMethod.MOM, st)
                 End If
                 If Me.StatusPAR(DistributionMOD.IDistribution.EstimationMethod.MMV) Then
-                    _NotableQuantiles(2, 1, j3) = Me.QUA(RP, DistributionMOD.IDistribution.EstimationMethod.MMV)
-                    _NotableQuantiles(2, 2, j3) = Me.StandardError(Globals.NotableRP(j3), DistributionMOD.IDistribution.EstimationMethod.MMV, st)
+                    _NotableQuantiles(2, 1, i) = Me.QUA(prob, DistributionMOD.IDistribution.EstimationMethod.MMV)
+                    _NotableQuantiles(2, 2, i) = Me.StandardError(Globals.NotableRP(i), DistributionMOD.IDistribution.EstimationMethod.MMV, st)
                 End If
                 If Me.StatusPAR(DistributionMOD.IDistribution.EstimationMethod.MML) Then
-                    _NotableQuantiles(3, 1, j3) = Me.QUA(RP, DistributionMOD.IDistribution.EstimationMethod.MML)
-                    _NotableQuantiles(3, 2, j3) = Me.StandardError(Globals.NotableRP(j3), DistributionMOD.IDistribution.EstimationMethod.MML, st)
+                    _NotableQuantiles(3, 1, i) = Me.QUA(prob, DistributionMOD.IDistribution.EstimationMethod.MML)
+                    _NotableQuantiles(3, 2, i) = Me.StandardError(Globals.NotableRP(i), DistributionMOD.IDistribution.EstimationMethod.MML, st)
                 End If
             Next
 
             'calcula cuantiles Observados
             ReDim _ObservedQuantiles(3, 10, n)
 
-            For j3 = 1 To n
-                For j4 = 0 To 4
-                    Plotpos = CType(j4, Globals.PlotPosition)
-                    ' RP is 1 minus the empirical probability of rank j3, and 1/(1 − RP) recovers
-                    ' its return period. For example, 0.05 gives RP = 0.95 and T = 20.
-                    RP = 1 - Globals.EmpiricalProbability(Plotpos, j3, n)
+            For i = 1 To n
+                For j = 0 To 4
+                    Plotpos = CType(j, Globals.PlotPosition)
+                    ' prob is 1 minus the empirical probability of rank i, and 1/(1 − prob) recovers
+                    ' its return period. For example, 0.05 gives prob = 0.95 and T = 20.
+                    prob = 1 - Globals.EmpiricalProbability(Plotpos, i, n)
                     If Me.StatusPAR(DistributionMOD.IDistribution.EstimationMethod.MOM) Then
-                        ' Column j4 + 1 holds the quantile and j4 + 6 its standard error, for each
+                        ' Column j + 1 holds the quantile and j + 6 its standard error, for each
                         ' of the five plotting positions.
-                        _ObservedQuantiles(1, j4 + 1, j3) = Me.QUA(RP, DistributionMOD.IDistribution.EstimationMethod.MOM)
-                        _ObservedQuantiles(1, j4 + 6, j3) = Me.StandardError(1 / (1 - RP), DistributionMOD.IDistribution.EstimationMethod.MOM, st)
+                        _ObservedQuantiles(1, j + 1, i) = Me.QUA(prob, DistributionMOD.IDistribution.EstimationMethod.MOM)
+                        _ObservedQuantiles(1, j + 6, i) = Me.StandardError(1 / (1 - prob), DistributionMOD.IDistribution.EstimationMethod.MOM, st)
                     End If
                     If Me.StatusPAR(DistributionMOD.IDistribution.EstimationMethod.MMV) Then
-                        _ObservedQuantiles(2, j4 + 1, j3) = Me.QUA(RP, DistributionMOD.IDistribution.EstimationMethod.MMV)
-                        _ObservedQuantiles(2, j4 + 6, j3) = Me.StandardError(1 / (1 - RP), DistributionMOD.IDistribution.EstimationMethod.MMV, st)
+                        _ObservedQuantiles(2, j + 1, i) = Me.QUA(prob, DistributionMOD.IDistribution.EstimationMethod.MMV)
+                        _ObservedQuantiles(2, j + 6, i) = Me.StandardError(1 / (1 - prob), DistributionMOD.IDistribution.EstimationMethod.MMV, st)
                     End If
                     If Me.StatusPAR(DistributionMOD.IDistribution.EstimationMethod.MML) Then
-                        _ObservedQuantiles(3, j4 + 1, j3) = Me.QUA(RP, DistributionMOD.IDistribution.EstimationMethod.MML)
-                        _ObservedQuantiles(3, j4 + 6, j3) = Me.StandardError(1 / (1 - RP), DistributionMOD.IDistribution.EstimationMethod.MML, st)
+                        _ObservedQuantiles(3, j + 1, i) = Me.QUA(prob, DistributionMOD.IDistribution.EstimationMethod.MML)
+                        _ObservedQuantiles(3, j + 6, i) = Me.StandardError(1 / (1 - prob), DistributionMOD.IDistribution.EstimationMethod.MML, st)
                     End If
                 Next
             Next
@@ -609,15 +609,15 @@ Module dist_LP3
                 ' Row iChi holds the result for the binning picked by Case iChi.
                 Select Case iChi
                     Case 1
-                        chiM = Histograma.Histograma.NumIntMeth.Sturges
+                        NumIntMethod = Histograma.Histograma.NumIntMeth.Sturges
                     Case 2
-                        chiM = Histograma.Histograma.NumIntMeth.Scott
+                        NumIntMethod = Histograma.Histograma.NumIntMeth.Scott
                     Case 3
-                        chiM = Histograma.Histograma.NumIntMeth.Freedman
+                        NumIntMethod = Histograma.Histograma.NumIntMeth.Freedman
                     Case 4
-                        chiM = Histograma.Histograma.NumIntMeth.Knuth
+                        NumIntMethod = Histograma.Histograma.NumIntMeth.Knuth
                     Case 5
-                        chiM = Histograma.Histograma.NumIntMeth.Shimazaki_Shinomoto
+                        NumIntMethod = Histograma.Histograma.NumIntMeth.Shimazaki_Shinomoto
                 End Select
 
 
@@ -625,10 +625,10 @@ Module dist_LP3
                 If Me.StatusPAR(DistributionMOD.IDistribution.EstimationMethod.MOM) Then
                     Try
                         ' The tests read prj.myStats.Data, not st.Data.
-                        StatTests.ChiSquared(chiM, prj.myStats.Data, Me, DistributionMOD.IDistribution.EstimationMethod.MOM, chi1, chi2, df)
-                        ' Column 3 holds the chi2 output, 4 chi1 and 5 the degrees of freedom; −1
+                        StatTests.ChiSquared(NumIntMethod, prj.myStats.Data, Me, DistributionMOD.IDistribution.EstimationMethod.MOM, pValue, StatTest, NumInt)
+                        ' Column 3 holds the statistic, 4 the p-value and 5 the number of classes; −1
                         ' marks a skipped or failed test.
-                        _GoodnessOfFit(iChi, 1, 3) = chi2 : _GoodnessOfFit(iChi, 1, 4) = chi1 : _GoodnessOfFit(iChi, 1, 5) = df
+                        _GoodnessOfFit(iChi, 1, 3) = StatTest : _GoodnessOfFit(iChi, 1, 4) = pValue : _GoodnessOfFit(iChi, 1, 5) = NumInt
                     Catch ex As Exception
                         _GoodnessOfFit(iChi, 1, 3) = -1 : _GoodnessOfFit(iChi, 1, 4) = -1 : _GoodnessOfFit(iChi, 1, 5) = -1
                         'resetea los valores
@@ -639,8 +639,8 @@ Module dist_LP3
                 'maxima verosimilitud
                 If Me.StatusPAR(DistributionMOD.IDistribution.EstimationMethod.MMV) Then
                     Try
-                        StatTests.ChiSquared(chiM, prj.myStats.Data, Me, DistributionMOD.IDistribution.EstimationMethod.MMV, chi1, chi2, df)
-                        _GoodnessOfFit(iChi, 2, 3) = chi2 : _GoodnessOfFit(iChi, 2, 4) = chi1 : _GoodnessOfFit(iChi, 2, 5) = df
+                        StatTests.ChiSquared(NumIntMethod, prj.myStats.Data, Me, DistributionMOD.IDistribution.EstimationMethod.MMV, pValue, StatTest, NumInt)
+                        _GoodnessOfFit(iChi, 2, 3) = StatTest : _GoodnessOfFit(iChi, 2, 4) = pValue : _GoodnessOfFit(iChi, 2, 5) = NumInt
                     Catch ex As Exception
                         _GoodnessOfFit(iChi, 2, 3) = -1 : _GoodnessOfFit(iChi, 2, 4) = -1 : _GoodnessOfFit(iChi, 2, 5) = -1
                     End Try
@@ -651,8 +651,8 @@ Module dist_LP3
                 'metodo momentos lineales
                 If Me.StatusPAR(DistributionMOD.IDistribution.EstimationMethod.MML) Then
                     Try
-                        StatTests.ChiSquared(chiM, prj.myStats.Data, Me, DistributionMOD.IDistribution.EstimationMethod.MML, chi1, chi2, df)
-                        _GoodnessOfFit(iChi, 3, 3) = chi2 : _GoodnessOfFit(iChi, 3, 4) = chi1 : _GoodnessOfFit(iChi, 3, 5) = df
+                        StatTests.ChiSquared(NumIntMethod, prj.myStats.Data, Me, DistributionMOD.IDistribution.EstimationMethod.MML, pValue, StatTest, NumInt)
+                        _GoodnessOfFit(iChi, 3, 3) = StatTest : _GoodnessOfFit(iChi, 3, 4) = pValue : _GoodnessOfFit(iChi, 3, 5) = NumInt
                     Catch ex As Exception
                         _GoodnessOfFit(iChi, 3, 3) = -1 : _GoodnessOfFit(iChi, 3, 4) = -1 : _GoodnessOfFit(iChi, 3, 5) = -1
                     End Try
@@ -666,10 +666,10 @@ Module dist_LP3
             'metodo momentos
             If Me.StatusPAR(DistributionMOD.IDistribution.EstimationMethod.MOM) Then
                 Try
-                    StatTests.KolmogorovSmirnov(prj.myStats.Data, Me, DistributionMOD.IDistribution.EstimationMethod.MOM, chi1, chi2)
+                    StatTests.KolmogorovSmirnov(prj.myStats.Data, Me, DistributionMOD.IDistribution.EstimationMethod.MOM, pValue, StatTest)
                     ' Kolmogorov–Smirnov results fill columns 1–2 of row 1, beside the chi-squared
                     ' columns 3–5 of the same row.
-                    _GoodnessOfFit(1, 1, 1) = chi2 : _GoodnessOfFit(1, 1, 2) = chi1
+                    _GoodnessOfFit(1, 1, 1) = StatTest : _GoodnessOfFit(1, 1, 2) = pValue
                 Catch ex As Exception
                     _GoodnessOfFit(1, 1, 1) = -1 : _GoodnessOfFit(1, 1, 2) = -1
                 End Try
@@ -679,8 +679,8 @@ Module dist_LP3
             'maxima verosimilitud
             If Me.StatusPAR(DistributionMOD.IDistribution.EstimationMethod.MMV) Then
                 Try
-                    StatTests.KolmogorovSmirnov(prj.myStats.Data, Me, DistributionMOD.IDistribution.EstimationMethod.MMV, chi1, chi2)
-                    _GoodnessOfFit(1, 2, 1) = chi2 : _GoodnessOfFit(1, 2, 2) = chi1
+                    StatTests.KolmogorovSmirnov(prj.myStats.Data, Me, DistributionMOD.IDistribution.EstimationMethod.MMV, pValue, StatTest)
+                    _GoodnessOfFit(1, 2, 1) = StatTest : _GoodnessOfFit(1, 2, 2) = pValue
                 Catch ex As Exception
                     _GoodnessOfFit(1, 2, 1) = -1 : _GoodnessOfFit(1, 2, 2) = -1
                 End Try
@@ -691,8 +691,8 @@ Module dist_LP3
             'metodo momentos lineales
             If Me.StatusPAR(DistributionMOD.IDistribution.EstimationMethod.MML) Then
                 Try
-                    StatTests.KolmogorovSmirnov(prj.myStats.Data, Me, DistributionMOD.IDistribution.EstimationMethod.MML, chi1, chi2)
-                    _GoodnessOfFit(1, 3, 1) = chi2 : _GoodnessOfFit(1, 3, 2) = chi1
+                    StatTests.KolmogorovSmirnov(prj.myStats.Data, Me, DistributionMOD.IDistribution.EstimationMethod.MML, pValue, StatTest)
+                    _GoodnessOfFit(1, 3, 1) = StatTest : _GoodnessOfFit(1, 3, 2) = pValue
                 Catch ex As Exception
                     _GoodnessOfFit(1, 3, 1) = -1 : _GoodnessOfFit(1, 3, 2) = -1
                 End Try
@@ -705,11 +705,11 @@ Module dist_LP3
         ''' Accepts only finite Par(1) to Par(NumPar) with Par(1) &gt; 0; index 0 is not read.
         ''' </summary>
         Private Function VerifyParameters(ByVal par() As Double) As Boolean
-            Dim i3 As Integer
+            Dim i As Integer
 
-            For i3 = 1 To NumPar
+            For i = 1 To NumPar
 
-                If Double.IsNaN(par(i3)) Or Double.IsInfinity(par(i3)) Then Return False
+                If Double.IsNaN(par(i)) Or Double.IsInfinity(par(i)) Then Return False
 
             Next
 
