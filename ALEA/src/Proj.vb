@@ -38,7 +38,7 @@ Module Proj
             Set(ByVal value As System.Array)
                 Dim i As Integer
                 Dim uL As Integer = value.GetUpperBound(0)
-                Dim ta2(uL) As Double
+                Dim logData(uL) As Double
                 Dim tmpdta(uL) As Double
                 ' Both arrays are treated as 1-based: element 0 stays 0 and is never read from
                 ' value. For an upper bound of 3, elements 1 to 3 are copied and logged.
@@ -46,12 +46,12 @@ Module Proj
                     tmpdta(i) = value(i)
                     ' Values of zero give -Infinity and negative values give NaN. They are stored
                     ' without a check.
-                    ta2(i) = Math.Log(tmpdta(i))
+                    logData(i) = Math.Log(tmpdta(i))
                 Next
                 ' Any data change marks the project unsaved before listeners are told.
                 Me.Saved = False
                 Me.myStats.Data = tmpdta
-                Me.myLogStats.Data = ta2
+                Me.myLogStats.Data = logData
                 RaiseEvent DataChanged()
             End Set
         End Property
