@@ -252,7 +252,7 @@ Public Class SampleGraph
                 .XAxis.Title.Text = "Class (m³/s)"
                 .YAxis.Title.Text = YLabel
                 list1.Add(xaxis, yaxis)
-                Dim myBar As BarItem = .AddBar("x", list1, Color.Black)
+                .AddBar("x", list1, Color.Black)
                 .XAxis.MajorTic.IsBetweenLabels = True
                 ' An ordinal axis puts the bars at equal spacing, using the class centres as
                 ' labels.

@@ -414,9 +414,7 @@ Module dist_LP3
 
             Try
                 Dim Znor As GammaBeta.Normaldist = New GammaBeta.Normaldist(0, 1)
-                Dim mu, sigma2, gamma, z, k, k2, k3, k4, k5 As Double
-                mu = Parameters(3) + Parameters(1) * Parameters(2) 'media
-                sigma2 = Parameters(2) * Parameters(1) ^ 2  'var
+                Dim gamma, k, k2, k3, k4, k5 As Double
                 gamma = 2 / Math.Sqrt(Parameters(2)) 'coeficiente de sesgo
 
                 ' Exceedance 1/T becomes non-exceedance; T = 100 gives k = invcdf(0.99) ≈ 2.326.
