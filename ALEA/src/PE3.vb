@@ -406,8 +406,8 @@ Module dist_PE3
                     Dim q As Double = 2 * t
                     v = 2 * beta
                     Dim chi2 As New ChisqDist(v)
-                    ' IsValid is always True, so this line leaves the flag unchanged. Status flags are
-                    ' only ever cleared in this class; nothing sets them back to True after the
+                    ' IsValid is always True, so this line leaves the flag unchanged. Status flags
+                    ' are only ever cleared in this class; nothing sets them back to True after the
                     ' constructor.
                     If Method <> EstimationMethod.MOM Then Me.StatusCDF(Method) = IsValid And Me.StatusCDF(Method)
                     y = chi2.cdf(q)

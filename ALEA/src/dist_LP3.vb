@@ -582,8 +582,8 @@ Module dist_LP3
             For i = 1 To n
                 For j = 0 To 4
                     Plotpos = CType(j, Globals.PlotPosition)
-                    ' prob is 1 minus the empirical probability of rank i, and 1/(1 − prob) recovers
-                    ' its return period. For example, 0.05 gives prob = 0.95 and T = 20.
+                    ' prob is 1 minus the empirical probability of rank i, and 1/(1 − prob)
+                    ' recovers its return period. For example, 0.05 gives prob = 0.95 and T = 20.
                     prob = 1 - Globals.EmpiricalProbability(Plotpos, i, n)
                     If Me.StatusPAR(DistributionMOD.IDistribution.EstimationMethod.MOM) Then
                         ' Column j + 1 holds the quantile and j + 6 its standard error, for each
@@ -624,8 +624,8 @@ Module dist_LP3
                     Try
                         ' The tests read prj.myStats.Data, not st.Data.
                         StatTests.ChiSquared(NumIntMethod, prj.myStats.Data, Me, DistributionMOD.IDistribution.EstimationMethod.MOM, pValue, StatTest, NumInt)
-                        ' Column 3 holds the statistic, 4 the p-value and 5 the number of classes; −1
-                        ' marks a skipped or failed test.
+                        ' Column 3 holds the statistic, 4 the p-value and 5 the number of classes;
+                        ' −1 marks a skipped or failed test.
                         _GoodnessOfFit(iChi, 1, 3) = StatTest : _GoodnessOfFit(iChi, 1, 4) = pValue : _GoodnessOfFit(iChi, 1, 5) = NumInt
                     Catch ex As Exception
                         _GoodnessOfFit(iChi, 1, 3) = -1 : _GoodnessOfFit(iChi, 1, 4) = -1 : _GoodnessOfFit(iChi, 1, 5) = -1
